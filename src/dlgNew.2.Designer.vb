@@ -1,0 +1,55 @@
+Partial Class dlgNew
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents grpChord As System.Windows.Forms.GroupBox
+    Friend WithEvents trvChord As System.Windows.Forms.TreeView
+    Friend WithEvents grpCopyright As System.Windows.Forms.GroupBox
+    Friend WithEvents txtCopyright As System.Windows.Forms.TextBox
+    Friend WithEvents btnOK As System.Windows.Forms.Button
+    Friend WithEvents pnlOldFile As System.Windows.Forms.Panel
+    Friend WithEvents chkSample As System.Windows.Forms.CheckBox
+    Friend WithEvents txtID As System.Windows.Forms.TextBox
+    Friend WithEvents grpProduct As System.Windows.Forms.GroupBox
+    Friend WithEvents txtURL As System.Windows.Forms.TextBox
+    Friend WithEvents lblAdvice As System.Windows.Forms.Label
+    Friend WithEvents txtAdvice As System.Windows.Forms.TextBox
+    Friend WithEvents grpExercises As System.Windows.Forms.GroupBox
+    Friend WithEvents rbtExeBass As System.Windows.Forms.RadioButton
+    Friend WithEvents rbtExeSop As System.Windows.Forms.RadioButton
+    Friend WithEvents chkExercises As System.Windows.Forms.CheckBox
+    Friend WithEvents grpTonality As System.Windows.Forms.GroupBox
+    Friend WithEvents rbtMinor As System.Windows.Forms.RadioButton
+    Friend WithEvents rbtMajor As System.Windows.Forms.RadioButton
+    Friend WithEvents cmbTonality As System.Windows.Forms.ComboBox
+    Friend WithEvents grpResolution As System.Windows.Forms.GroupBox
+    Friend WithEvents nudResolution As System.Windows.Forms.NumericUpDown
+    Friend WithEvents grpTimeSignature As System.Windows.Forms.GroupBox
+    Friend WithEvents cmbTimeLower As System.Windows.Forms.ComboBox
+    Friend WithEvents nudTimeUpper As System.Windows.Forms.NumericUpDown
+    Friend WithEvents grpBars As System.Windows.Forms.GroupBox
+    Friend WithEvents nudBars As System.Windows.Forms.NumericUpDown
+    Friend WithEvents grpTitle As System.Windows.Forms.GroupBox
+    Friend WithEvents txtTitle As System.Windows.Forms.TextBox
+    Friend WithEvents grpID As System.Windows.Forms.GroupBox
+    Friend WithEvents lblURL As System.Windows.Forms.Label
+    Friend WithEvents lblAdviceText As System.Windows.Forms.Label
+    Friend WithEvents btnHide As System.Windows.Forms.Button
+    Friend WithEvents grpOthers As System.Windows.Forms.GroupBox
+    Friend WithEvents chkMoreMod As System.Windows.Forms.CheckBox
+    Friend WithEvents chkNotHarmony As System.Windows.Forms.CheckBox
+    Friend WithEvents chkChangeKey As System.Windows.Forms.CheckBox
+    Friend WithEvents lblCorrection As System.Windows.Forms.Label
+    Friend WithEvents nudCorrection As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblChordAssistant As System.Windows.Forms.Label
+    Friend WithEvents nudChordAssistant As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lnkWhatsID As System.Windows.Forms.LinkLabel
+    Friend WithEvents chkInternalChange As System.Windows.Forms.CheckBox
+    Friend WithEvents txtCopyrighter As System.Windows.Forms.TextBox
+    Friend WithEvents txtComposer As System.Windows.Forms.TextBox
+    Friend WithEvents lblCopyright As System.Windows.Forms.Label
+    Friend WithEvents lblComposer As System.Windows.Forms.Label
+    Friend WithEvents lblTitle As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Cancel_Button As System.Windows.Forms.Button
+    Friend WithEvents OK_Button As System.Windows.Forms.Button
+End Class

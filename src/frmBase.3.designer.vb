@@ -1,0 +1,51 @@
+Partial Class frmBase
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents RemoveLicenseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblLink As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents WebToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeskTopHarmonySiteDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HarmonySiteHToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NaviToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NaviToolStripSeparatorMenu As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripbtnNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripbtnCorrect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TieToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SharpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FlatToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripBtnPlayTop As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripBtnPlay As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripBtnPause As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripBtnStop As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BassToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TenorToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents AltoToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SopranoToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents NaviToolStripBtn As System.Windows.Forms.ToolStripButton
+    Friend WithEvents NaviToolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents HowToToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ExeEditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExeEditToolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FreezeToolStripBtn As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CompleteToolStripBtn As System.Windows.Forms.ToolStripButton
+    Friend WithEvents HowToToolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EditNewToolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FreezToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewToolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents InitEditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CompleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KeyStartToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents KeyboardKToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveToolStripButton As System.Windows.Forms.ToolStripButton
+End Class
