@@ -74,3 +74,8 @@ Partial Public Class Chord
 
 
 End Class
+Partial Public Class Chord
+    Public Function Load(ByVal Index As Integer, ByVal Enabled As Integer) As Boolean
+        Return False
+    End Function
+End Class

@@ -2917,3 +2917,16 @@ ExitModule:
     End Structure
 
 End Module
+
+''' <summary>Voice numbers less one: FixVoicesAll compares Voice - 1 with these.</summary>
+Public Enum eVoice
+    Bass = 0
+    Tenor = 1
+    Alto = 2
+    Soprano = 3
+End Enum
+
+''' <summary>Key signature of a score: none is C major / A minor, no accidentals.</summary>
+Public Enum eTonality
+    none = 0
+End Enum

@@ -251,7 +251,7 @@ Public Class Ties
             .TieIndexPre(NoteIndex2) = Nothing
             .TieIndex(NoteIndex) = Nothing
             ' Repaint the area spanned by the two notes so the erased tie disappears.
-            Note.Area_ReDraw(.Self(NoteIndex), .Self(NoteIndex2))
+            Note.Area_ReDraw(.Area(NoteIndex), .Area(NoteIndex2))
         End With
 
         Call SetEdit(True)
@@ -366,7 +366,7 @@ Public Class Ties
         Catch ex As Exception
             ' Errors are shown rather than thrown, and the area redraw below still runs. Fields
             ' set before the failure stay stored.
-            MessageBox.Show(ex.Message, fMessage.StringWord(ufx.UT.Txt.tiedraw))
+            MessageBox.Show(ex.Message, fMessage.StringWord(301))
         End Try
         Call Note.Area_ReDraw(cNote(Index1), cNote(Index2))
     End Sub

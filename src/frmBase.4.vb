@@ -112,7 +112,7 @@ Partial Public Class frmBase
 
 
             With fControl
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer3.Panel2
                 .Top = 0
                 .Left = 0
@@ -122,7 +122,7 @@ Partial Public Class frmBase
             End With
 
             With fMain
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer3.Panel2
                 ' fMain starts directly below fControl, so fControl's height must be set first.
                 .Top = fControl.Height
@@ -133,7 +133,7 @@ Partial Public Class frmBase
             End With
 
             With fIndicator
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer3.Panel1
                 .Location = New Point(0, 0)
                 .Size = New Size(IndicatorWidth, IndicatorHeight)
@@ -142,7 +142,7 @@ Partial Public Class frmBase
 
 
             With fIO
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer1.Panel2
                 .Location = New Point(0, 0)
                 ' fIO is 10 pixels wider than the indicator, and its inner panel is 10 pixels
@@ -152,7 +152,7 @@ Partial Public Class frmBase
                 .Show()
             End With
             With fChord
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer3.Panel1
                 .Location = New Point(0, IndicatorHeight)
                 ' fChord sits directly under the indicator and takes the rest of the panel's
@@ -162,7 +162,7 @@ Partial Public Class frmBase
             End With
 
             With fMessage
-                .MdiParent = Me
+                .TopLevel = False
                 .Parent = SplitContainer2.Panel2
                 .Location = New Point(0, 0)
                 .Show()

@@ -530,7 +530,7 @@ Partial Public Class frmBase
             ' HalfInterval runs only when HalfNote gives a non-empty result. HalfNote is evaluated
             ' twice with the same arguments.
             If cNote.Voice(I) > 0 Then 'note not delete
-                V = cNote.Pitch(I)
+                V = cNote(I)
                 Hnote = cSharpFlat.HalfNote(I, 1, V)
                 If Hnote <> "" Then
                     cSharpFlat.HalfInterval(cSharpFlat.HalfNote(I, 1, V), I, 1)
@@ -546,7 +546,7 @@ Partial Public Class frmBase
         I = CurNoteIndex
         If I > 0 Then
             If cNote.Voice(I) > 0 Then 'note not delete
-                V = cNote.Pitch(I)
+                V = cNote(I)
                 Hnote = cSharpFlat.HalfNote(I, -1, V)
                 If Hnote <> "" Then
                     cSharpFlat.HalfInterval(cSharpFlat.HalfNote(I, -1, V), I, -1)

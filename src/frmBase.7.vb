@@ -257,7 +257,7 @@ Partial Public Class frmBase
             With cNote
                 If .Voice(CurNoteIndex) > 0 And _
                         .PitchNumber(CurNoteIndex) > 0 Then
-                    cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, 0, cNote(CurNoteIndex)), CurNoteIndex)
+                    cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, 0, cNote(CurNoteIndex)), CurNoteIndex, 0)
                 End If
             End With
 

@@ -1267,8 +1267,8 @@ Public Class frmMain
                     ' Direction 1 gives 4 and Direction 3 gives 1, so there is no move up from
                     ' voice 4 and no move down from voice 1.
                     If Voice = ((Direction Mod 3) * 3 + 1) Then Exit Function
-                    For AreaIndex = 1 To colAreaNotesIndex.Item(NoteIndex).Count
-                        SetDirection = CType(colAreaNotesIndex.Item(NoteIndex).Item(AreaIndex), Integer)
+                    For AreaIndex = 1 To colAreaNotesIndex(NoteIndex).Count
+                        SetDirection = CType(colAreaNotesIndex(NoteIndex).Item(AreaIndex), Integer)
                         ' The adjacent voice wins and ends the search. The voice one further away
                         ' is only a fallback when the adjacent note is missing or locked. Locked
                         ' notes are never chosen.
@@ -1285,10 +1285,10 @@ Public Class frmMain
                     If NoteIndex = 1 Then Exit Function
                     OldNoteIndex = NoteIndex - 1
                     Do While OldNoteIndex > 0
-                        For AreaIndex = 1 To colAreaNotesIndex.Item(OldNoteIndex).Count
+                        For AreaIndex = 1 To colAreaNotesIndex(OldNoteIndex).Count
                             With cNote
-                                If .Voice(colAreaNotesIndex.Item(OldNoteIndex).Item(AreaIndex)) = Voice And Not .Locked(colAreaNotesIndex.Item(OldNoteIndex).Item(AreaIndex)) Then
-                                    MoveCurrent = colAreaNotesIndex.Item(OldNoteIndex).Item(AreaIndex)
+                                If .Voice(colAreaNotesIndex(OldNoteIndex).Item(AreaIndex)) = Voice And Not .Locked(colAreaNotesIndex(OldNoteIndex).Item(AreaIndex)) Then
+                                    MoveCurrent = colAreaNotesIndex(OldNoteIndex).Item(AreaIndex)
                                     ' Exit Do leaves both loops before the decrement, so
                                     ' OldNoteIndex stays on the found area for the scroll below.
                                     ' Up and down moves leave it at 0 and never scroll.
@@ -1303,10 +1303,10 @@ Public Class frmMain
                     If NoteIndex = Score.AreaCount Then Exit Function
                     OldNoteIndex = NoteIndex + 1
                     Do While OldNoteIndex <= Score.AreaCount
-                        For AreaIndex = 1 To colAreaNotesIndex.Item(OldNoteIndex).Count
+                        For AreaIndex = 1 To colAreaNotesIndex(OldNoteIndex).Count
                             With cNote
-                                If .Voice(colAreaNotesIndex.Item(OldNoteIndex).Item(AreaIndex)) = Voice And Not .Locked(colAreaNotesIndex.Item(OldNoteIndex).Item(AreaIndex)) Then
-                                    MoveCurrent = colAreaNotesIndex.Item(OldNoteIndex).Item(AreaIndex)
+                                If .Voice(colAreaNotesIndex(OldNoteIndex).Item(AreaIndex)) = Voice And Not .Locked(colAreaNotesIndex(OldNoteIndex).Item(AreaIndex)) Then
+                                    MoveCurrent = colAreaNotesIndex(OldNoteIndex).Item(AreaIndex)
                                     Exit Do
                                 End If
                             End With
@@ -1707,8 +1707,8 @@ Public Class frmMain
         AreaNoteIndex = New Collection()
         Dim VoiceIni As Short = (CInt(Score.IsBase(Area)) + 1) * 3 + 1
         HalfCadence = False
-        For K As Integer = 1 To colAreaNotesIndex.Item(Area).Count
-            Dim NoteIndex As Integer = CType(colAreaNotesIndex.Item(Area).Item(K), Integer)
+        For K As Integer = 1 To colAreaNotesIndex(Area).Count
+            Dim NoteIndex As Integer = CType(colAreaNotesIndex(Area).Item(K), Integer)
             Dim AreaNote As clsNotes
             AreaNote = colNotes.Item(NoteIndex)
             BaseBass.Add(AreaNote, CStr(NoteIndex))
@@ -1726,8 +1726,8 @@ Public Class frmMain
                 Dim PreBar As Integer = Note.GetBar(Area)
                 Dim PreBarArea As Integer = Note.GetBar(PreArea)
                 Do While PreBar = PreBarArea
-                    For K As Integer = 1 To colAreaNotesIndex.Item(PreArea).Count
-                        Dim NoteIndex As Integer = CType(colAreaNotesIndex.Item(PreArea).Item(K), Integer)
+                    For K As Integer = 1 To colAreaNotesIndex(PreArea).Count
+                        Dim NoteIndex As Integer = CType(colAreaNotesIndex(PreArea).Item(K), Integer)
                         Dim AreaNote As clsNotes
                         AreaNote = colNotes.Item(NoteIndex)
                         BaseBass.Add(AreaNote, CStr(NoteIndex))

@@ -13,7 +13,7 @@ Public Class frmPanel
         tIndex = CurNoteIndex
         noteName = cNote.NotesName(tIndex)
 
-        j = cNote.Item(tIndex)
+        j = cNote(tIndex)
         mNote = fMain.picScore
         ' A voice of 0 or less gets the "1"/"2" labels. Abs keeps Voice * 2 - 1 and Voice * 2
         ' positive, so -1 maps to 1 or 2, and -2 maps to 3 or 4.
@@ -85,7 +85,7 @@ Public Class frmPanel
         lblWord(1) = "Delete"
         i = 1
         Voice = cNote.Voice(tIndex)
-        j = cNote.Item(tIndex)
+        j = cNote(tIndex)
         With cNote
             If Voice > 0 Then
                 note = cSharpFlat.HalfNote((tIndex), -1, j)

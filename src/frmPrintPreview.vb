@@ -597,7 +597,7 @@ Public Class frmPrintPreview
                     t = colTies(CurBar)
                     With t
                         ' The start and end of a tie can lie on different pages.
-                        CanvasNum_e1 = aryAreaCanvas(.Area(CurBar))
+                        CanvasNum_e1 = aryAreaCanvas(.AreaS(CurBar))
                         CanvasNum_e2 = aryAreaCanvas(.AreaE(CurBar))
                         If .Enabled(CurBar) Then
                             Draw_Tie(CurBar, .NoteIndex1(CurBar), .NoteIndex2(CurBar), picPrint, CanvasNum_e1, CanvasNum_e2)

@@ -1,0 +1,3 @@
+Public Class frmStart
+    Inherits System.Windows.Forms.Form
+End Class
