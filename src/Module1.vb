@@ -2540,13 +2540,13 @@ ExitModule:
 
     ''' <summary>
     ''' Serial number of the logical disk the program starts from, read through WMI
-    ''' Win32_LogicalDisk. DeviceID is the first two characters of the drive name, e.g. "C:".
+    ''' Win32_LogicalDisk. DeviceID is the drive name without its trailing "\", e.g. "C:" (on Linux the mount point, "/").
     ''' Returns Nothing when the property is missing.
     ''' </summary>
     Public Function VolumeSerialNumber() As String
         Dim Drive As New System.IO.DriveInfo(Application.StartupPath)
         Dim Disk As System.Management.ManagementObject
-        Dim DriveName As String = Drive.Name.Substring(0, 2)
+        Dim DriveName As String = Drive.Name.TrimEnd("\"c)
         Dim Query As String = "Win32_LogicalDisk.DeviceID=""" & DriveName & """"
         Disk = New System.Management.ManagementObject(Query)
         Dim Prop As System.Management.PropertyData
