@@ -490,15 +490,16 @@ Partial Public Class frmBase
         Else
             Dim str As String
             str = User.StrBoolean1
-            ' Same digit rule as IntBoolean1, read from the left. A non-empty StrBoolean1 needs at
-            ' least 6 characters, and each must be a digit, because CShort on anything else
+            ' Same digit rule as IntBoolean1, read from the left in DlgOption's order. A non-empty
+            ' StrBoolean1 needs 7 characters, and each must be a digit, because CShort on anything else
             ' throws.
             UserPlus.HidePrintChordName = If(CShort(str.Substring(0, 1)) - 2, True, False)
             UserPlus.HidePrintChordSymbol = If(CShort(str.Substring(1, 1)) - 2, True, False)
             UserPlus.w35Note = If(CShort(str.Substring(2, 1)) - 2, True, False)
             UserPlus.OverInterval = If(CShort(str.Substring(3, 1)) - 2, True, False)
             UserPlus.Chord6to1 = If(CShort(str.Substring(4, 1)) - 2, True, False)
-            UserPlus.CrossNote = If(CShort(str.Substring(5, 1)) - 2, True, False)
+            UserPlus.Limit56Down = If(CShort(str.Substring(5, 1)) - 2, True, False)
+            UserPlus.CrossNote = If(CShort(str.Substring(6, 1)) - 2, True, False)
         End If
         If User.StrBoolean2 = "" Then
         Else
