@@ -52,12 +52,67 @@ Partial Public Class dlgNew
         End If
     End Sub
 
-    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+    ''' <summary>
+    ''' The dialog's OK. With Tag "New" it builds a new Score of the size, metre and key shown; with
+    ''' Tag "Edit" it applies the other settings to the open exercise and keeps its size, keys and
+    ''' notes. Both then load the ticked chords, write InitNew2.txt for the next New and redraw.
+    ''' </summary>
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click, OK_Button.Click
 
         Dim oldFile, strChord As String
         Dim sFile As Integer
         Dim fPath As System.IO.StreamWriter
         Dim ctr1, ctr2, ctr3 As Integer
+
+        ' The score is built first, because the chords below are loaded by Score.IsMinor(0).
+        If Me.Tag = "New" Then
+            Score = New ScorePreset
+            With Score
+                .Bars = CInt(nudBars.Value)
+                .TimeSignature_Upper = CShort(nudTimeUpper.Value)
+                .TimeSignature_Lower = CShort(cmbTimeLower.Text)
+                .Resolution = CShort(nudResolution.Value)
+                .AreaCount = .Bars * .TimeSignature_Upper * .Resolution
+                ReDim .Tonality(.AreaCount)
+                ReDim .IsMinor(.AreaCount)
+                ReDim .IsBase(.AreaCount)
+                ' The inverse of dlgNew_Load's SelectedIndex = 7 + CInt(IsMinor) - Tonality.
+                For ctr1 = 0 To .AreaCount
+                    .IsMinor(ctr1) = rbtMinor.Checked
+                    .Tonality(ctr1) = CShort(7 + CInt(rbtMinor.Checked) - cmbTonality.SelectedIndex)
+                Next
+                .RangeSopH = User.RangeSopH
+                .RangeSopL = User.RangeSopL
+                .RangeAltH = User.RangeAltH
+                .RangeAltL = User.RangeAltL
+                .RangeTnrH = User.RangeTnrH
+                .RangeTnrL = User.RangeTnrL
+                .RangeBasH = User.RangeBasH
+                .RangeBasL = User.RangeBasL
+                ' OpenFiles licenses a "User_" exercise up to the creator's entry level, so the new
+                ' score is licensed here in the same way.
+                .EntryValue = EntryValue
+                .UnLock = True
+            End With
+            IsLicense = True
+            User.FileNumberDefault += 1
+        End If
+        For ctr1 = 0 To Score.AreaCount
+            Score.IsBase(ctr1) = rbtExeBass.Checked
+        Next
+        Score.IsExercises = chkExercises.Checked
+        Score.Advice = txtAdvice.Text
+        Score.CommentURL = txtURL.Text
+        ' The inverse of dlgNew_Load: two digits of composer length, the composer, the copyright.
+        Score.CreatorCopyright = Format(txtComposer.Text.Length, "00") & txtComposer.Text & txtCopyrighter.Text
+        ScorePlus.ChangeKey = chkChangeKey.Checked
+        ScorePlus.NotHarmony = chkNotHarmony.Checked
+        ScorePlus.MoreModulate = chkMoreMod.Checked
+        ScorePlus.InternalChange = chkInternalChange.Checked
+        ' Packed as OpenFiles unpacks them: one digit per flag, 1 on and 2 off, at string positions
+        ' 8, 7, 6 and 5, and 2 in the five leading digits so the value always has nine digits.
+        Score.IntBoolean1 = 222220000 + (CInt(chkChangeKey.Checked) + 2) + (CInt(chkNotHarmony.Checked) + 2) * 10 +
+            (CInt(chkMoreMod.Checked) + 2) * 100 + (CInt(chkInternalChange.Checked) + 2) * 1000
 
         ' grpChord is enabled only while exercises are checked. Otherwise the chord collection and
         ' both levels on Score are left unchanged.
@@ -100,7 +155,8 @@ Partial Public Class dlgNew
         End With
         Call frmBase.EditNewToolStripButtons(True)
 
-        Score.ID = txtID.Text
+        ' dlgNew_Load strips this prefix again, and OpenFiles licenses "User_" files by EntryValue.
+        Score.ID = "User_" & txtID.Text
         Score.IsSample = chkSample.Checked
         Score.Title = txtTitle.Text
         Score.Copyright = txtCopyright.Text
@@ -131,12 +187,66 @@ Partial Public Class dlgNew
 
             .Close()
         End With
+
+        ' The next New starts from these settings: one value a line, in the order dlgNew_Load
+        ' reads them. The shown tree goes into its slot first (slot 1 major, slot 0 minor).
+        If rbtMajor.Checked Then NodesSetCollection(1) Else NodesSetCollection(0)
+        fPath = New System.IO.StreamWriter(Application.UserAppDataPath & "\InitNew2.txt", False, System.Text.Encoding.Default)
+        With fPath
+            .WriteLine(nudBars.Value)
+            .WriteLine(nudTimeUpper.Value)
+            .WriteLine(cmbTimeLower.SelectedIndex)
+            .WriteLine(nudResolution.Value)
+            .WriteLine(rbtMinor.Checked)
+            .WriteLine(cmbTonality.SelectedIndex)
+            .WriteLine(chkExercises.Checked)
+            .WriteLine(rbtExeBass.Checked)
+            .WriteLine(nudChordAssistant.Value)
+            .WriteLine(nudCorrection.Value)
+            .WriteLine(txtCopyright.Text)
+            .WriteLine(txtID.Text)
+            .WriteLine(txtURL.Text)
+            .WriteLine(txtAdvice.Text)
+            .WriteLine(txtComposer.Text)
+            .WriteLine(txtCopyrighter.Text)
+            .WriteLine()
+            .WriteLine()
+            .WriteLine(chkSample.Checked)
+            .WriteLine(chkChangeKey.Checked)
+            .WriteLine(chkNotHarmony.Checked)
+            .WriteLine(chkMoreMod.Checked)
+            For ctr1 = 1 To 6
+                .WriteLine(chkInternalChange.Checked)
+            Next
+            For ctr1 = 0 To 1
+                .WriteLine(ColTreeViewCheck(ctr1).Count)
+                For Each objCheck As Object In ColTreeViewCheck(ctr1)
+                    .WriteLine(objCheck)
+                Next
+            Next
+            .Close()
+        End With
+
+        ' The chord pane shows the chords just loaded. Only a new score is laid out again; Edit
+        ' keeps the score's areas and its notes.
+        Score_Initialize(fChord.picChord, False)
+        If Me.Tag = "New" Then
+            Score_Initialize(fMain.picScore, True)
+            frmBase.Control_Lock(0)
+            frmBase.lblTitle.Text = Score.Title
+        End If
         Call SetEdit(True)
         ' DialogResult is set before Close so the caller sees OK.
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
         Me.Close()
         fMain.Select()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        ' The score is left as it was.
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Close()
     End Sub
 
     Private Sub txtAdvice_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAdvice.TextChanged
