@@ -1,6 +1,7 @@
 ''' <summary>
 ''' File > New: the dialog's own OK builds the score it describes, and Cancel leaves the score alone.
 ''' </summary>
+<Collection("Module1")>
 Public Class NewExerciseTests
 
     ''' <summary>
@@ -18,6 +19,7 @@ Public Class NewExerciseTests
             .rbtMinor.Checked = True
             .cmbTonality.SelectedIndex = 5
             .chkChangeKey.Checked = True
+            .chkSample.Checked = True
         End With
         Return dlg
     End Function
@@ -43,6 +45,7 @@ Public Class NewExerciseTests
         Assert.Equal(9, Score.AreaCount)
         Assert.Equal(1S, Score.Tonality(0))
         Assert.True(ScorePlus.ChangeKey)
+        ' The Sample flag came back, so the exercise opens licensed in every edition.
         Assert.True(IsLicense)
     End Sub
 
