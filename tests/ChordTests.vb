@@ -1,3 +1,8 @@
+''' <summary>
+''' Tests of Chord.Load. They share Module1 state (cChord, the key tables), so they run in the
+''' "Module1" collection, never beside other tests touching it.
+''' </summary>
+<Collection("Module1")>
 Public Class ChordTests
     ''' <summary>
     ''' dlgNew's load sequence in a major key for the ticked tags 31 (V7) and 231 (V of IV, a
@@ -25,14 +30,21 @@ Public Class ChordTests
     ''' <summary>
     ''' The chord pane spells each note through GetPosition from the chord's Note and Position:
     ''' V7 in C major, V of V in A major (sharps) and the Neapolitan in B-flat minor (flats).
+    ''' The shared key tables and voice range are put back afterwards.
     ''' </summary>
     <Fact>
     Public Sub GetPositionSpellsTheChordNotes()
-        Score.RangeTnrH = 127
-        ReDim ArrayTonality(60)
-        Assert.Equal("G B D F", Spell(31, 0, False, {55, 59, 62, 65}))
-        Assert.Equal("B D# F# A", Spell(111, 3, False, {47, 51, 54, 57}))
-        Assert.Equal("Cb Eb Gb", Spell(1311, -5, True, {47, 51, 54}))
+        Dim SavedScore As ScorePreset = Score, SavedTonality() As Short = ArrayTonality
+        Dim SavedModTonality() As Short = CType(ArrayModTonality.Clone, Short())
+        Try
+            Score.RangeTnrH = 127
+            ReDim ArrayTonality(60)
+            Assert.Equal("G B D F", Spell(31, 0, False, {55, 59, 62, 65}))
+            Assert.Equal("B D# F# A", Spell(111, 3, False, {47, 51, 54, 57}))
+            Assert.Equal("Cb Eb Gb", Spell(1311, -5, True, {47, 51, 54}))
+        Finally
+            Score = SavedScore : ArrayTonality = SavedTonality : ArrayModTonality = SavedModTonality
+        End Try
     End Sub
 
     Private Function Spell(ByVal Index As Integer, ByVal Tonality As Short, ByVal IsMinor As Boolean, ByVal Pitches() As Integer) As String
