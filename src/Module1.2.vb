@@ -131,9 +131,16 @@ Partial Module Module1
 
         'DRAW
         fMain.AutoScrollPosition = New Point(0, 0)
+        ' A score takes just its systems, fMain scrolling over them; an empty one the client
+        ' area, as frmMain_Load gives it.
         With Canvas
-            .Width = Math.Max(fMain.ClientRectangle.Width, CInt(StepWidth) + LeftMargin * 2)
-            .Height = Math.Max(fMain.ClientRectangle.Height - 50, CInt(100 + 271.2F * StepCount))
+            If Score.Bars > 0 Then
+                .Width = CInt(StepWidth) + LeftMargin * 2
+                .Height = CInt(100 + 271.2F * StepCount)
+            Else
+                .Width = fMain.ClientRectangle.Width
+                .Height = fMain.ClientRectangle.Height - 50
+            End If
         End With
         If flagGraphics IsNot Nothing Then flagGraphics.Dispose()
         flagScore = New Bitmap(Canvas.Width, Canvas.Height)
