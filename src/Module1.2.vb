@@ -7,7 +7,7 @@ Partial Module Module1
     ''' key box and key label. Chord labels take their saved state from colChordLabelTemp when a
     ''' file is being opened; with IsEditable the saved lock is dropped, as on unfreezing. For
     ''' fChord.picChord it draws the single system and fills the chord tree and the Modulate list.
-    ''' Score.Bars = 0 gives staves-free, area-free panes.
+    ''' With Score.Bars = 0 the score pane stays blank and has no areas.
     ''' </summary>
     Public Sub Score_Initialize(ByVal Canvas As PictureBox, ByVal IsEditable As Boolean)
         Dim Key As Short = Score.Tonality(0)
