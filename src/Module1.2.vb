@@ -145,7 +145,7 @@ Partial Module Module1
         If flagGraphics IsNot Nothing Then flagGraphics.Dispose()
         flagScore = New Bitmap(Canvas.Width, Canvas.Height)
         flagGraphics = Graphics.FromImage(flagScore)
-        flagGraphics.FillRectangle(clrScore, 0, 0, Canvas.Width, Canvas.Height)
+        Note.Score_Paint(0, 0, Canvas.Width, Canvas.Height, clrScore, Canvas)
         For Steps = 1 To StepCount
             Staff_Draw(flagGraphics, Steps, LeftMargin, LeftMargin + StepWidth, Steps = 1)
         Next
