@@ -1,0 +1,140 @@
+''' <summary>
+''' Tests of the harmony checker. Each test builds a C major score in 4/4 with one area per beat
+''' through the program's own loaders (Notes2.Load, ChordLabel, cChord.Load) and reads colCorrect.
+''' Module1 state is shared, so these tests must not run in parallel with others touching it.
+''' </summary>
+<Collection("Module1")>
+Public Class CorrectTests
+
+    ''' <summary>
+    ''' Passage: areas separated by ",", each "-" (no note) or the MIDI pitches of bass, tenor, alto
+    ''' and soprano (0 = rest), optionally followed by "=chord" (the chosen chord) and "h" (half
+    ''' cadence). Options names the correction options switched on.
+    ''' </summary>
+    Private Shared Sub Build(ByVal Passage As String, Optional ByVal Options As String = "")
+        Dim Areas() As String = Passage.Split(","c)
+        Dim n As Integer = Areas.Length
+        Score.AreaCount = n
+        Score.Bars = (n + 3) \ 4
+        Score.TimeSignature_Upper = 4
+        Score.Resolution = 1
+        ReDim Score.Tonality(n)
+        ReDim Score.IsMinor(n)
+        ReDim Score.IsBase(n)
+        ReDim colAreaNotesIndex(n)
+        colNotes.Clear()
+        colChordLabel.Clear()
+        colCorrect.Clear()
+        MaxNotesIndex = 0
+        MaxCorrectIndex = 0
+        UserPlus = New UserPresetPlus With {.CrossNote = Options.Contains("Cross"), .OverInterval = Options.Contains("Over"),
+            .w35Note = Options.Contains("w35"), .Chord6to1 = Options.Contains("6to1"), .Limit56Down = Options.Contains("56")}
+        cChord.InitChordCollection(0)
+        For Each ChordIndex As Integer In {1, 2, 3, 4, 5, 11, 12, 13, 14, 21, 22, 23, 31, 32, 33, 34}
+            cChord.Load(ChordIndex, 0)
+        Next
+        For Area As Integer = 1 To n
+            colAreaNotesIndex(Area) = New Collection
+            Dim Label As New ChordLabel(Area, (Area - 1) \ 4 + 1, (Area - 1) Mod 4 + 1, 1, 0, 32)
+            colChordLabel.Add(Label)
+            Dim Parts() As String = Areas(Area - 1).Trim.Split(" "c)
+            If Parts(0) = "-" Then Continue For
+            For Voice As Short = 1 To 4
+                Dim Index As Integer = Note.Load("Q", Area)
+                cNote = colNotes(CStr(Index))
+                cNote(Index) = Area
+                cNote.Voice(Index) = Voice
+                cNote.PitchNumber(Index) = CShort(Parts(Voice - 1))
+            Next
+            For Each Part As String In Parts.Skip(4)
+                If Part.StartsWith("=") Then Label.ChordIndex = CInt(Part.Substring(1))
+                If Part = "h" Then Label.HalfCadence = True
+            Next
+        Next
+    End Sub
+
+    Private Shared Function Items() As List(Of Correct)
+        Return colCorrect.Cast(Of Correct).ToList
+    End Function
+
+    <Fact>
+    Public Sub CorrectAllListsFifthsAndCrossedVoicesAtTheirAreas()
+        ' I - II with fifths between bass and tenor, then V with the tenor above the alto.
+        Build("48 55 64 72,50 57 65 69,43 67 62 71", "Cross")
+        cCorrect.Correct_All(True)
+        Dim List As List(Of Correct) = Items()
+        Assert.Equal(2, List.Count)
+        Assert.Equal({8, 1, 2, 1, 2}, {List(0).Rule, List(0).Area1, List(0).Area2, List(0).Voice1, List(0).Voice2})
+        Assert.Equal({10, 3, 3, 2, 3}, {List(1).Rule, List(1).Area1, List(1).Area2, List(1).Voice1, List(1).Voice2})
+        Assert.True(List(0).Enabled)
+        Assert.Equal(CStr(List(1).Index), CStr(CType(colCorrect(CStr(List(1).Index)), Correct).Index))
+    End Sub
+
+    <Fact>
+    Public Sub CorrectAreaDropsAMendedFaultAndKeepsTheOthers()
+        Build("48 55 64 72,50 57 65 69,43 67 62 71", "Cross")
+        cCorrect.Correct_All(True)
+        ' The tenor of area 2 moves from A3 to F3: no more fifths with the bass.
+        cNote.PitchNumber(CurrentAreaVoiceIndex(2, 2)) = 53
+        cCorrect.Correct_Area(2)
+        Assert.Equal({10}, Items.Select(Function(Item) CInt(Item.Rule)))
+    End Sub
+
+    <Fact>
+    Public Sub CheckChordPrefersTheChosenChordWhenItFits()
+        Build("43 59 62 67,48 55 64 72 =4,48 55 64 0,0 0 0 0")
+        Assert.Equal(31, cCorrect.CheckChord(31, 1))   ' G B D G fits V7 as well as V
+        Assert.Equal(4, cCorrect.CheckChord(0, 1))     ' nothing chosen: the first that fits
+        Assert.Equal(1, cCorrect.CheckChord(4, 2))     ' V does not fit C E G C
+        Assert.Equal(0, cCorrect.CheckChord(0, 3))     ' soprano rest
+        Assert.Equal(0, cCorrect.CheckChord(0, 4))     ' four rests
+    End Sub
+
+    <Fact>
+    Public Sub AreaChordCollectionFiltersByTheGivenPart()
+        Build("48 50 65 71")   ' C D F B: no chord holds all four
+        Dim Indexes = Function(BSS As Short) cCorrect.GetAreaChordCollection(1, BSS).Cast(Of Chord).Select(Function(c) c.Index).ToArray
+        Assert.Equal({"1", "22"}, Indexes(1))   ' bass C
+        Assert.Equal({"4", "14", "23", "31", "32", "33", "34"}, Indexes(4))   ' soprano B
+        Assert.Empty(Indexes(0))
+        Assert.Equal(0, cCorrect.GetAreaChordCollection(0, 0).Count)
+    End Sub
+
+    <Theory>
+    <InlineData(1, "", "48 55 64 72 =4", 1, 1, True)>
+    <InlineData(1, "", "48 55 64 72 =1", 1, 1, False)>
+    <InlineData(2, "", "48 50 65 71", 1, 1, True)>
+    <InlineData(2, "", "48 55 64 72", 1, 1, False)>
+    <InlineData(3, "", "43 59 62 67,41 57 65 72", 1, 2, True)>
+    <InlineData(3, "", "41 57 65 72,43 59 62 67", 1, 2, False)>
+    <InlineData(4, "", "-,-,-,48 55 64 72,48 52 67 72", 4, 5, True)>
+    <InlineData(4, "", "48 55 64 72,-,-,-,48 52 67 72", 1, 5, False)>
+    <InlineData(5, "", "48 55 64 72 h", 1, 1, True)>
+    <InlineData(5, "", "43 59 62 67 =4 h", 1, 1, False)>
+    <InlineData(6, "6to1", "45 57 64 72,48 55 64 72", 1, 2, True)>
+    <InlineData(6, "", "45 57 64 72,48 55 64 72", 1, 2, False)>
+    <InlineData(7, "", "43 59 62 71", 1, 1, True)>
+    <InlineData(7, "", "43 59 62 67", 1, 1, False)>
+    <InlineData(8, "", "48 55 64 72,50 57 65 69", 1, 2, True)>
+    <InlineData(8, "", "48 55 64 72,53 57 65 72", 1, 2, False)>
+    <InlineData(9, "", "48 55 64 72,53 57 65 77", 1, 2, True)>
+    <InlineData(9, "", "48 55 64 72,53 57 65 72", 1, 2, False)>
+    <InlineData(10, "Cross", "48 67 64 72", 1, 1, True)>
+    <InlineData(10, "Cross", "48 55 64 72", 1, 1, False)>
+    <InlineData(10, "", "48 67 64 72", 1, 1, False)>
+    <InlineData(11, "Over", "48 55 64 79", 1, 1, True)>
+    <InlineData(11, "Over", "48 55 64 72", 1, 1, False)>
+    <InlineData(11, "", "48 55 64 79", 1, 1, False)>
+    <InlineData(12, "w35", "48 64 67 76", 1, 1, True)>
+    <InlineData(12, "w35", "48 55 64 72", 1, 1, False)>
+    <InlineData(12, "", "48 64 67 76", 1, 1, False)>
+    <InlineData(13, "56", "43 59 62 67,45 57 64 72", 1, 2, True)>
+    <InlineData(13, "56", "43 59 62 67,45 60 64 69", 1, 2, False)>
+    <InlineData(13, "", "43 59 62 67,45 57 64 72", 1, 2, False)>
+    Public Sub RuleFiresOnlyOnItsFault(ByVal Rule As Short, ByVal Options As String, ByVal Passage As String, ByVal Area1 As Integer, ByVal Area2 As Integer, ByVal Fires As Boolean)
+        Build(Passage, Options)
+        cCorrect.Correct_All(True)
+        Assert.Equal(Fires, Items.Any(Function(Item) Item.Rule = Rule AndAlso Item.Area1 = Area1 AndAlso Item.Area2 = Area2))
+    End Sub
+
+End Class
