@@ -74,12 +74,14 @@ Public Class Correct
     ''' 0 when PreChordIndex may go to ChordIndex at these places, else the rule code: 4 when the
     ''' same chord runs from a weak beat into the first beat of the next bar, 6 for VI to I when
     ''' the option "VI to I" is checked, 3 for a dominant chord followed by a subdominant one. The
-    ''' beat is taken from the areas; across a change of key everything is allowed.
+    ''' beat is taken from the areas. Anything may follow a half cadence, which ends a phrase, and
+    ''' across a change of key everything is allowed.
     ''' </summary>
     Public Function ChordSequence(ByVal PreChordIndex As Integer, ByVal ChordIndex As Integer, ByVal PreArea As Integer, ByVal Area As Integer, ByVal PreBar As Integer, ByVal Bar As Integer, ByVal PreBeat As Integer, ByVal Beat As Integer) As Short
         Dim PreDegree As Short = Degree(PreChordIndex)
         Dim CurDegree As Short = Degree(ChordIndex)
         If PreArea > 0 And Area > 0 Then
+            If CType(colChordLabel.Item(PreArea), ChordLabel).HalfCadence Then Return 0
             If Score.Tonality(PreArea) <> Score.Tonality(Area) Or Score.IsMinor(PreArea) <> Score.IsMinor(Area) Then Return 0
             Dim BarArea As Integer = Score.TimeSignature_Upper * Score.Resolution
             If Bar > PreBar And (Area - 1) Mod BarArea = 0 And (PreArea - 1) Mod BarArea <> 0 Then
@@ -263,8 +265,8 @@ Public Class Correct
 
     ''' <summary>
     ''' Rules between two successive full areas: consecutive fifths (8) and octaves (9) for every
-    ''' pair of voices that both move, the progression (ChordSequence) unless the first area is a
-    ''' half cadence, and with the option 56Limit the leading tone in V to VI (13).
+    ''' pair of voices that both move, the progression (ChordSequence), and with the option
+    ''' 56Limit the leading tone in V to VI (13).
     ''' </summary>
     Private Sub Check_Link(ByVal PreArea As Integer, ByVal Area As Integer)
         Dim PrePitch(4), Pitch(4) As Short
@@ -286,7 +288,7 @@ Public Class Correct
         Dim ChordLabel As ChordLabel = colChordLabel.Item(Area)
         Dim PreChordIndex As Integer = CheckChord(PreLabel.ChordIndex, PreArea)
         Dim ChordIndex As Integer = CheckChord(ChordLabel.ChordIndex, Area)
-        If PreChordIndex > 0 And ChordIndex > 0 And Not PreLabel.HalfCadence Then
+        If PreChordIndex > 0 And ChordIndex > 0 Then
             Dim Rule As Short = ChordSequence(PreChordIndex, ChordIndex, PreArea, Area, PreLabel.Bar, ChordLabel.Bar, PreLabel.Beat, ChordLabel.Beat)
             If Rule > 0 Then Add_Correct(Rule, PreArea, Area)
         End If

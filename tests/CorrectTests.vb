@@ -107,6 +107,7 @@ Public Class CorrectTests
     <InlineData(2, "", "48 55 64 72", 1, 1, False)>
     <InlineData(3, "", "43 59 62 67,41 57 65 72", 1, 2, True)>
     <InlineData(3, "", "41 57 65 72,43 59 62 67", 1, 2, False)>
+    <InlineData(3, "", "43 59 62 67 h,41 57 65 72", 1, 2, False)>
     <InlineData(4, "", "-,-,-,48 55 64 72,48 52 67 72", 4, 5, True)>
     <InlineData(4, "", "48 55 64 72,-,-,-,48 52 67 72", 1, 5, False)>
     <InlineData(5, "", "48 55 64 72 h", 1, 1, True)>
