@@ -119,7 +119,7 @@ Public Class CorrectTests
     <InlineData(8, "", "48 55 64 72,50 57 65 69", 1, 2, True)>
     <InlineData(8, "", "48 55 64 72,53 57 65 72", 1, 2, False)>
     <InlineData(9, "", "48 55 64 72,53 57 65 77", 1, 2, True)>
-    <InlineData(9, "", "48 55 64 72,53 57 65 72", 1, 2, False)>
+    <InlineData(9, "", "48 55 64 72,48 55 64 72", 1, 2, False)>
     <InlineData(10, "Cross", "48 67 64 72", 1, 1, True)>
     <InlineData(10, "Cross", "48 55 64 72", 1, 1, False)>
     <InlineData(10, "", "48 67 64 72", 1, 1, False)>
