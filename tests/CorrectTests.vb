@@ -15,7 +15,6 @@ Public Class CorrectTests
         Dim Areas() As String = Passage.Split(","c)
         Dim n As Integer = Areas.Length
         Score.AreaCount = n
-        Score.Bars = (n + 3) \ 4
         Score.TimeSignature_Upper = 4
         Score.Resolution = 1
         ReDim Score.Tonality(n)
@@ -67,7 +66,7 @@ Public Class CorrectTests
         Assert.Equal({8, 1, 2, 1, 2}, {List(0).Rule, List(0).Area1, List(0).Area2, List(0).Voice1, List(0).Voice2})
         Assert.Equal({10, 3, 3, 2, 3}, {List(1).Rule, List(1).Area1, List(1).Area2, List(1).Voice1, List(1).Voice2})
         Assert.True(List(0).Enabled)
-        Assert.Equal(CStr(List(1).Index), CStr(CType(colCorrect(CStr(List(1).Index)), Correct).Index))
+        Assert.Same(List(1), colCorrect(CStr(List(1).Index)))
     End Sub
 
     <Fact>
