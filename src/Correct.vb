@@ -8,7 +8,9 @@
 ''' 2 no chord fits, 3 forbidden progression, 4 progression against the metre, 5 half cadence not
 ''' on V, 6 VI to I, 7 doubled leading tone, 8 consecutive fifths, 9 consecutive octaves, 10 crossed
 ''' voices, 11 upper voices more than an octave apart, 12 doubled third, 13 leading tone of V not
-''' rising to the tonic in V to VI.
+''' rising to the tonic in V to VI. Each correction option of the Options dialog, when checked,
+''' allows what its rule forbids: Cross Note 10, Over Interval 11, w35Note 12, 56Limit 13 and
+''' VI to I 6. The Cross Note box is hidden, so crossed voices are always reported.
 ''' </summary>
 Public Class Correct
     Public Index As Integer
@@ -72,8 +74,8 @@ Public Class Correct
 
     ''' <summary>
     ''' 0 when PreChordIndex may go to ChordIndex at these places, else the rule code: 4 when the
-    ''' same chord runs from a weak beat into the first beat of the next bar, 6 for VI to I when
-    ''' the option "VI to I" is checked, 3 for a dominant chord followed by a subdominant one. The
+    ''' same chord runs from a weak beat into the first beat of the next bar, 6 for VI to I unless
+    ''' the option "VI to I" allows it, 3 for a dominant chord followed by a subdominant one. The
     ''' beat is taken from the areas. Anything may follow a half cadence, which ends a phrase, and
     ''' across a change of key everything is allowed.
     ''' </summary>
@@ -88,7 +90,7 @@ Public Class Correct
                 If PreChordIndex = ChordIndex Or (PreDegree > 0 And PreDegree = CurDegree) Then Return 4
             End If
         End If
-        If UserPlus.Chord6to1 And PreDegree = 6 And CurDegree = 1 Then Return 6
+        If Not UserPlus.Chord6to1 And PreDegree = 6 And CurDegree = 1 Then Return 6
         ' Function: I, III, VI tonic; II, IV subdominant; V, VII and I/5 (the cadential six-four)
         ' dominant. The step from dominant to subdominant is the forbidden one.
         If (PreDegree = 5 Or PreDegree = 7 Or PreChordIndex Mod 1000 = 21) And (CurDegree = 2 Or CurDegree = 4) Then Return 3
@@ -216,8 +218,9 @@ Public Class Correct
 
     ''' <summary>
     ''' Rules within one full area: chord fit (1, 2) and the half cadence (5) where the chord box
-    ''' is enabled, the doubled leading tone (7), and the options Cross Note (10), Over Interval
-    ''' (11) and w35Note (12).
+    ''' is enabled, the doubled leading tone (7), crossed voices (10), upper voices more than an
+    ''' octave apart (11) and the doubled third (12), each of the last three unless its option
+    ''' (Cross Note, Over Interval, w35Note) allows it.
     ''' </summary>
     Private Sub Check_Area(ByVal Area As Integer)
         Dim Pitch(4) As Short
@@ -237,17 +240,17 @@ Public Class Correct
             End If
         End With
         If CurrentArea(Area, "OverLap11") > 1 Then Add_Correct(7, Area, Area)
-        If UserPlus.CrossNote Then
+        If Not UserPlus.CrossNote Then
             For Voice As Short = 2 To 4
                 If Pitch(Voice) < Pitch(Voice - 1) Then Add_Correct(10, Area, Area, Voice - 1, Voice)
             Next
         End If
-        If UserPlus.OverInterval Then
+        If Not UserPlus.OverInterval Then
             For Voice As Short = 3 To 4
                 If Pitch(Voice) - Pitch(Voice - 1) > 12 Then Add_Correct(11, Area, Area, Voice - 1, Voice)
             Next
         End If
-        If UserPlus.w35Note And AreaChord > 0 Then
+        If Not UserPlus.w35Note And AreaChord > 0 Then
             ' Slot 3 of a chord is its third.
             Dim Third As Integer = CInt(cChord.GetChord(CStr(AreaChord))(3))
             Dim ThirdVoice As Short = 0
@@ -265,8 +268,8 @@ Public Class Correct
 
     ''' <summary>
     ''' Rules between two successive full areas: consecutive fifths (8) and octaves (9) for every
-    ''' pair of voices that both move, the progression (ChordSequence), and with the option
-    ''' 56Limit the leading tone in V to VI (13).
+    ''' pair of voices that both move, the progression (ChordSequence), and the leading tone in V
+    ''' to VI (13) unless the option 56Limit allows it to fall.
     ''' </summary>
     Private Sub Check_Link(ByVal PreArea As Integer, ByVal Area As Integer)
         Dim PrePitch(4), Pitch(4) As Short
@@ -292,7 +295,7 @@ Public Class Correct
             Dim Rule As Short = ChordSequence(PreChordIndex, ChordIndex, PreArea, Area, PreLabel.Bar, ChordLabel.Bar, PreLabel.Beat, ChordLabel.Beat)
             If Rule > 0 Then Add_Correct(Rule, PreArea, Area)
         End If
-        If UserPlus.Limit56Down And Degree(PreChordIndex) = 5 And Degree(ChordIndex) = 6 Then
+        If Not UserPlus.Limit56Down And Degree(PreChordIndex) = 5 And Degree(ChordIndex) = 6 Then
             For Voice As Short = 1 To 4
                 If ToneOf(PrePitch(Voice), PreArea) = 11 And Pitch(Voice) <> PrePitch(Voice) + 1 Then Add_Correct(13, PreArea, Area, Voice)
             Next

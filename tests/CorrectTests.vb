@@ -9,7 +9,7 @@ Public Class CorrectTests
     ''' <summary>
     ''' Passage: areas separated by ",", each "-" (no note) or the MIDI pitches of bass, tenor, alto
     ''' and soprano (0 = rest), optionally followed by "=chord" (the chosen chord) and "h" (half
-    ''' cadence). Options names the correction options switched on.
+    ''' cadence). Options names the correction options checked.
     ''' </summary>
     Private Shared Sub Build(ByVal Passage As String, Optional ByVal Options As String = "")
         Dim Areas() As String = Passage.Split(","c)
@@ -59,7 +59,7 @@ Public Class CorrectTests
     <Fact>
     Public Sub CorrectAllListsFifthsAndCrossedVoicesAtTheirAreas()
         ' I - II with fifths between bass and tenor, then V with the tenor above the alto.
-        Build("48 55 64 72,50 57 65 69,43 67 62 71", "Cross")
+        Build("48 55 64 72,50 57 65 69,43 67 62 71")
         cCorrect.Correct_All(True)
         Dim List As List(Of Correct) = Items()
         Assert.Equal(2, List.Count)
@@ -71,9 +71,10 @@ Public Class CorrectTests
 
     <Fact>
     Public Sub CorrectAreaDropsAMendedFaultAndKeepsTheOthers()
-        Build("48 55 64 72,50 57 65 69,43 67 62 71", "Cross")
+        Build("48 55 64 72,50 57 65 69,43 67 62 71", "w35")
         cCorrect.Correct_All(True)
-        ' The tenor of area 2 moves from A3 to F3: no more fifths with the bass.
+        ' The tenor of area 2 moves from A3 to F3 (doubling the third, allowed here): no more
+        ' fifths with the bass.
         cNote.PitchNumber(CurrentAreaVoiceIndex(2, 2)) = 53
         cCorrect.Correct_Area(2)
         Assert.Equal({10}, Items.Select(Function(Item) CInt(Item.Rule)))
@@ -111,26 +112,26 @@ Public Class CorrectTests
     <InlineData(4, "", "48 55 64 72,-,-,-,48 52 67 72", 1, 5, False)>
     <InlineData(5, "", "48 55 64 72 h", 1, 1, True)>
     <InlineData(5, "", "43 59 62 67 =4 h", 1, 1, False)>
-    <InlineData(6, "6to1", "45 57 64 72,48 55 64 72", 1, 2, True)>
-    <InlineData(6, "", "45 57 64 72,48 55 64 72", 1, 2, False)>
+    <InlineData(6, "", "45 57 64 72,48 55 64 72", 1, 2, True)>
+    <InlineData(6, "6to1", "45 57 64 72,48 55 64 72", 1, 2, False)>
     <InlineData(7, "", "43 59 62 71", 1, 1, True)>
     <InlineData(7, "", "43 59 62 67", 1, 1, False)>
     <InlineData(8, "", "48 55 64 72,50 57 65 69", 1, 2, True)>
     <InlineData(8, "", "48 55 64 72,53 57 65 72", 1, 2, False)>
     <InlineData(9, "", "48 55 64 72,53 57 65 77", 1, 2, True)>
     <InlineData(9, "", "48 55 64 72,48 55 64 72", 1, 2, False)>
-    <InlineData(10, "Cross", "48 67 64 72", 1, 1, True)>
-    <InlineData(10, "Cross", "48 55 64 72", 1, 1, False)>
-    <InlineData(10, "", "48 67 64 72", 1, 1, False)>
-    <InlineData(11, "Over", "48 55 64 79", 1, 1, True)>
-    <InlineData(11, "Over", "48 55 64 72", 1, 1, False)>
-    <InlineData(11, "", "48 55 64 79", 1, 1, False)>
-    <InlineData(12, "w35", "48 64 67 76", 1, 1, True)>
-    <InlineData(12, "w35", "48 55 64 72", 1, 1, False)>
-    <InlineData(12, "", "48 64 67 76", 1, 1, False)>
-    <InlineData(13, "56", "43 59 62 67,45 57 64 72", 1, 2, True)>
-    <InlineData(13, "56", "43 59 62 67,45 60 64 69", 1, 2, False)>
-    <InlineData(13, "", "43 59 62 67,45 57 64 72", 1, 2, False)>
+    <InlineData(10, "", "48 67 64 72", 1, 1, True)>
+    <InlineData(10, "", "48 55 64 72", 1, 1, False)>
+    <InlineData(10, "Cross", "48 67 64 72", 1, 1, False)>
+    <InlineData(11, "", "48 55 64 79", 1, 1, True)>
+    <InlineData(11, "", "48 55 64 72", 1, 1, False)>
+    <InlineData(11, "Over", "48 55 64 79", 1, 1, False)>
+    <InlineData(12, "", "48 64 67 76", 1, 1, True)>
+    <InlineData(12, "", "48 55 64 72", 1, 1, False)>
+    <InlineData(12, "w35", "48 64 67 76", 1, 1, False)>
+    <InlineData(13, "", "43 59 62 67,45 57 64 72", 1, 2, True)>
+    <InlineData(13, "", "43 59 62 67,45 60 64 69", 1, 2, False)>
+    <InlineData(13, "56", "43 59 62 67,45 57 64 72", 1, 2, False)>
     Public Sub RuleFiresOnlyOnItsFault(ByVal Rule As Short, ByVal Options As String, ByVal Passage As String, ByVal Area1 As Integer, ByVal Area2 As Integer, ByVal Fires As Boolean)
         Build(Passage, Options)
         cCorrect.Correct_All(True)
