@@ -1,9 +1,7 @@
 ''' <summary>
 ''' Tests of the harmony checker. Each test builds a C major score in 4/4 with one area per beat
 ''' through the program's own loaders (Notes2.Load, ChordLabel, cChord.Load) and reads colCorrect.
-''' Module1 state is shared, so these tests must not run in parallel with others touching it.
 ''' </summary>
-<Collection("Module1")>
 Public Class CorrectTests
 
     ''' <summary>
