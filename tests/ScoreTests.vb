@@ -1,5 +1,9 @@
 Public Class ScoreTests
 
+    Public Sub New()
+        TestApp.Base.Select()
+    End Sub
+
     ''' <summary>
     ''' Sets Score to Bars bars of 4/4, one area per beat, C major.
     ''' </summary>

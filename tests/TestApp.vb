@@ -1,16 +1,27 @@
+Imports System.Reflection
 Imports DeskTopHarmony2._00
 
 ''' <summary>
 ''' Starts the program once per test run the way its Main does (the default instance
-''' My.Forms.frmBase, shown, so frmBase_Load builds every pane), and pumps its messages.
+''' My.Forms.frmBase, shown, so frmBase_Load builds every pane and TimerStart runs the start-up
+''' check), and pumps its messages. Modal message boxes are closed as they appear, their texts
+''' kept in Dialogs.
 ''' </summary>
 Friend Module TestApp
+
+    Friend ReadOnly Dialogs As New List(Of String)
+    Private WithEvents Closer As New Timer With {.Interval = 100}
 
     Friend ReadOnly Property Base As frmBase
         Get
             Static Started As Boolean
             If Not Started Then
                 Started = True
+                ' The test host is not the program's StartupPath, so the first start's copy of the
+                ' shipped exercises to the documents folder is done here.
+                My.Computer.FileSystem.CopyDirectory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Exercises"), _
+                    IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "DeskTopHarmony2", "Exercises"), True)
+                Closer.Start()
                 DeskTopHarmony2._00.My.MyProject.Forms.frmBase.Show()
                 Pump(2500)
             End If
@@ -27,12 +38,22 @@ Friend Module TestApp
         Loop
     End Sub
 
+    Private Sub Closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Closer.Tick
+        For Each Box As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Box.GetType().Name = "MessageBoxForm" Then
+                Dim Text As FieldInfo = Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Dialogs.Add(If(Text Is Nothing, Box.Text, CStr(Text.GetValue(Box))))
+                Box.Close()
+            End If
+        Next
+    End Sub
+
     ''' <summary>Writes the shared sample exercise (Sample flag set, bass given) and opens it.</summary>
     Friend Function OpenSample() As String
         Dim Path As String = IO.Path.Combine(IO.Path.GetTempPath(), "dth-sample.hmn")
         Dim Tool As New ProcessStartInfo("python3", """" & IO.Path.GetFullPath("../../../../../shared/tools/gen_hmn.py") & """ """ & Path & """") With {.UseShellExecute = False}
         Process.Start(Tool).WaitForExit()
-        Dim b = Base
+        Base.Select()
         fIO.OpenFiles(Path)
         Pump(300)
         Return Path
