@@ -4,10 +4,6 @@
 ''' </summary>
 <Collection("Module1")>
 Public Class ChordTests
-
-    Public Sub New()
-        TestApp.Base.Select()
-    End Sub
     ''' <summary>
     ''' dlgNew's load sequence in a major key for the ticked tags 31 (V7) and 231 (V of IV, a
     ''' minor-key chord only): each chord goes into the list of its mode, an index that is no

@@ -1,8 +1,5 @@
+<Collection("Module1")>
 Public Class ScoreTests
-
-    Public Sub New()
-        TestApp.Base.Select()
-    End Sub
 
     ''' <summary>
     ''' Sets Score to Bars bars of 4/4, one area per beat, C major.

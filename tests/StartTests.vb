@@ -1,5 +1,6 @@
 Imports DeskTopHarmony2._00
 
+<Collection("Module1")>
 Public Class StartTests
     <Fact>
     Public Sub StartBuildsMainWindowWithPanesAndMenuTexts()

@@ -2,6 +2,21 @@ Imports System.Reflection
 Imports DeskTopHarmony2._00
 
 ''' <summary>
+''' Every test shares the program's Module1 state, so all test classes are in this one
+''' collection (run one at a time), and the program is started before the first of them.
+''' </summary>
+<CollectionDefinition("Module1")>
+Public Class Module1Collection
+    Implements ICollectionFixture(Of StartedProgram)
+End Class
+
+Public Class StartedProgram
+    Public Sub New()
+        TestApp.Base.Select()
+    End Sub
+End Class
+
+''' <summary>
 ''' Starts the program once per test run the way its Main does (the default instance
 ''' My.Forms.frmBase, shown, so frmBase_Load builds every pane and TimerStart runs the start-up
 ''' check), and pumps its messages. Modal message boxes are closed as they appear, their texts

@@ -1,6 +1,7 @@
 Imports System.Reflection
 Imports DeskTopHarmony2._00
 
+<Collection("Module1")>
 Public Class UpdateNoticeTests
 
     ''' <summary>
