@@ -1,3 +1,4 @@
+<Collection("Module1")>
 Public Class ScoreTests
 
     ''' <summary>
