@@ -1,53 +1,77 @@
 ''' <summary>
-''' Tests of the harmony checker. Each test builds a C major score in 4/4 with one area per beat
-''' through the program's own loaders (Notes2.Load, ChordLabel, cChord.Load) and reads colCorrect.
+''' Tests of the harmony checker. Each test writes a short exercise, opens it the way the program
+''' does and reads colCorrect.
 ''' </summary>
+<Collection("Module1")>
 Public Class CorrectTests
 
     ''' <summary>
-    ''' Passage: areas separated by ",", each "-" (no note) or the MIDI pitches of bass, tenor, alto
-    ''' and soprano (0 = rest), optionally followed by "=chord" (the chosen chord) and "h" (half
-    ''' cadence). Options names the correction options checked.
+    ''' Writes Passage as an exercise file in the layout of shared/tools/gen_hmn.py (C major, 4/4,
+    ''' one area per beat, whole bars, Sample flag set, chords 1-5, 11-14, 21-23 and 31-34) and
+    ''' opens it with fIO.OpenFiles. Areas are separated by ",", each "-" (no note) or the MIDI
+    ''' pitches of bass, tenor, alto and soprano (0 = rest), optionally followed by "=chord" (the
+    ''' chosen chord) and "h" (half cadence). Options names the correction options checked.
     ''' </summary>
     Private Shared Sub Build(ByVal Passage As String, Optional ByVal Options As String = "")
         Dim Areas() As String = Passage.Split(","c)
-        Dim n As Integer = Areas.Length
-        Score.AreaCount = n
-        Score.TimeSignature_Upper = 4
-        Score.Resolution = 1
-        ReDim Score.Tonality(n)
-        ReDim Score.IsMinor(n)
-        ReDim Score.IsBase(n)
-        ReDim colAreaNotesIndex(n)
-        colNotes.Clear()
-        colChordLabel.Clear()
+        Dim n As Integer = ((Areas.Length + 3) \ 4) * 4
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "dth-correct.hmn")
+        Using W As New BinaryWriter(File.Create(FileName))
+            Dim S = Sub(Text As String)
+                        W.Write(CShort(Text.Length))
+                        W.Write(Text.ToCharArray)
+                    End Sub
+            Dim I2 = Sub(Value As Integer) W.Write(CShort(Value))
+            Dim B = Sub(Value As Boolean) W.Write(CShort(If(Value, -1, 0)))
+            Dim A = Sub(Value As Integer)
+                        I2(1) : W.Write(n + 1) : W.Write(0)
+                        For i As Integer = 0 To n : I2(Value) : Next
+                    End Sub
+            S("DeskTopHarmony") : W.Write(2) : W.Write(1)
+            S("") : I2(0) : W.Write(n) : W.Write(n \ 4) : I2(3) : S("") : I2(2) : I2(0) : S("Correct.hmn") : S("") : W.Write(0)
+            S("OKEDAWAY") : I2(0) : A(0) : B(True) : A(0) : B(True) : I2(0) : S("")
+            For Each Range As Integer In {81, 60, 74, 55, 69, 48, 62, 41} : I2(Range) : Next
+            I2(1) : I2(100) : I2(4) : I2(4) : S("Correct") : A(0) : I2(1) : W.Write(0) : W.Write(0)
+            I2(0) : I2(0) : W.Write(0) : W.Write(0) : W.Write(0!) : W.Write(0!) : S("") : S("") : B(False) : B(False)
+            W.Write(n)
+            Dim Notes As New List(Of Integer())   ' area, voice, pitch
+            For Area As Integer = 1 To n
+                Dim Parts() As String = If(Area > Areas.Length, "-", Areas(Area - 1)).Trim.Split(" "c)
+                Dim ChordIndex As Integer = 0
+                For Each Part As String In Parts.Skip(4)
+                    If Part.StartsWith("=") Then ChordIndex = CInt(Part.Substring(1))
+                Next
+                W.Write(Area) : W.Write(ChordIndex) : B(True) : W.Write(0) : W.Write(1) : W.Write(0) : S("")
+                B(Parts.Contains("h")) : W.Write(0) : S("") : W.Write(0!) : B(False)
+                If Parts(0) <> "-" Then
+                    For Voice As Integer = 1 To 4
+                        Notes.Add({Area, Voice, CInt(Parts(Voice - 1))})
+                    Next
+                End If
+            Next
+            Dim Chords() As Integer = {1, 2, 3, 4, 5, 11, 12, 13, 14, 21, 22, 23, 31, 32, 33, 34}
+            W.Write(Chords.Length)
+            For Each ChordIndex As Integer In Chords : W.Write(ChordIndex) : Next
+            W.Write(Notes.Count)
+            For Index As Integer = 1 To Notes.Count
+                Dim Area As Integer = Notes(Index - 1)(0), Voice As Integer = Notes(Index - 1)(1), Pitch As Integer = Notes(Index - 1)(2)
+                ' Staff position: C3 is 14, one step per white key; a rest sits at its voice's place.
+                Dim Position As Integer = If(Pitch = 0, {0, 9, 17, 31, 48}(Voice), (Pitch \ 12 - 2) * 7 + {0, 0, 1, 1, 2, 3, 3, 4, 4, 5, 5, 6}(Pitch Mod 12))
+                Dim Glyph As String = If(Pitch = 0, "Y", If(Voice Mod 2 = 1, "Q", "q"))
+                W.Write(Area) : I2((Area - 1) Mod 4 + 1) : W.Write((Area - 1) \ 4 + 1) : I2((Area - 1) Mod 4 + 1) : I2(0) : W.Write(0.25!)
+                B(True) : B(True) : W.Write(0!) : W.Write(Index) : W.Write(0) : W.Write(0) : W.Write(0) : I2(0) : W.Write(0!) : W.Write(0!)
+                B(False) : S(Glyph) : I2(Pitch) : I2(Position) : W.Write(0!) : W.Write(1) : S("") : W.Write(0) : W.Write(0) : B(True)
+                I2(Voice) : W.Write(0) : W.Write(0) : W.Write(0!) : W.Write(0!) : S("") : S("") : B(False) : B(False)
+            Next
+            W.Write(0) : W.Write(0)
+        End Using
+        fIO.OpenFiles(FileName)
         colCorrect.Clear()
-        MaxNotesIndex = 0
-        MaxCorrectIndex = 0
-        UserPlus = New UserPresetPlus With {.CrossNote = Options.Contains("Cross"), .OverInterval = Options.Contains("Over"),
-            .w35Note = Options.Contains("w35"), .Chord6to1 = Options.Contains("6to1"), .Limit56Down = Options.Contains("56")}
-        cChord.InitChordCollection(0)
-        For Each ChordIndex As Integer In {1, 2, 3, 4, 5, 11, 12, 13, 14, 21, 22, 23, 31, 32, 33, 34}
-            cChord.Load(ChordIndex, 0)
-        Next
-        For Area As Integer = 1 To n
-            colAreaNotesIndex(Area) = New Collection
-            Dim Label As New ChordLabel(Area, (Area - 1) \ 4 + 1, (Area - 1) Mod 4 + 1, 1, 0, 32)
-            colChordLabel.Add(Label)
-            Dim Parts() As String = Areas(Area - 1).Trim.Split(" "c)
-            If Parts(0) = "-" Then Continue For
-            For Voice As Short = 1 To 4
-                Dim Index As Integer = Note.Load("Q", Area)
-                cNote = colNotes(CStr(Index))
-                cNote(Index) = Area
-                cNote.Voice(Index) = Voice
-                cNote.PitchNumber(Index) = CShort(Parts(Voice - 1))
-            Next
-            For Each Part As String In Parts.Skip(4)
-                If Part.StartsWith("=") Then Label.ChordIndex = CInt(Part.Substring(1))
-                If Part = "h" Then Label.HalfCadence = True
-            Next
-        Next
+        UserPlus.CrossNote = Options.Contains("Cross")
+        UserPlus.OverInterval = Options.Contains("Over")
+        UserPlus.w35Note = Options.Contains("w35")
+        UserPlus.Chord6to1 = Options.Contains("6to1")
+        UserPlus.Limit56Down = Options.Contains("56")
     End Sub
 
     Private Shared Function Items() As List(Of Correct)
