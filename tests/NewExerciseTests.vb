@@ -8,7 +8,6 @@ Public Class NewExerciseTests
     ''' Shows dlgNew as File > New does (Tag "New") and fills the size, metre and key.
     ''' </summary>
     Private Function ShowNew() As dlgNew
-        Dim b = TestApp.Base
         Dim dlg As New dlgNew
         dlg.Tag = "New"
         dlg.Show()
