@@ -432,7 +432,6 @@ Public Class frmMain
                     Dim ChordLabel As ChordLabel = CType(sender, ChordLabel)
                     With ChordLabel
                         If .EnabledChordBox Then
-                            .Visible = False
                             .Width = .DefaultWidth * 2
                             ' Worked: default width 20 at left 100 becomes width 40 at left 90,
                             ' centred on the old place.
@@ -449,7 +448,6 @@ Public Class frmMain
                                     fChord.ChordBuild(.ChordIndex, Score.Tonality(.Area), CType(Score.IsMinor(.Area), Boolean))
                                 End If
                             End If
-                            .Visible = True
                             .BringToFront()
                         End If
                     End With
@@ -463,7 +461,6 @@ Public Class frmMain
             If Not fIndicator.lblPlay.Visible Then
                 Dim ChordLabel As ChordLabel = CType(sender, ChordLabel)
                 With ChordLabel
-                    .Visible = False
                     .Left = .DefaultLeft
                     .Width = .DefaultWidth
                     .Font = New Font(Me.Font.Name, Single.Parse(8))
@@ -483,7 +480,6 @@ Public Class frmMain
                         .Text = fMessage.ChordName(.ChordIndex)
                         .ForeColor = .CheckForeColor
                     End If
-                    .Visible = True
                 End With
                 StaticCount = 0
             End If
