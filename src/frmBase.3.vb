@@ -329,10 +329,10 @@ Partial Public Class frmBase
         End If
 
         ' Each flag gives "1" for True and "0" for False, replacing the first three characters of
-        ' CheckValue. For example, True, False, True with "000xyz" gives "101xyz". CheckValue must
-        ' hold at least three characters, or Substring throws.
+        ' CheckValue. For example, True, False, True with "000xyz" gives "101xyz". Mono's Save writes
+        ' a setting that was never touched as empty, so CheckValue is padded to its default length.
         CheckConfigFile = (CInt(User.NoStartUp) * -1) & (CInt(User.FileOpened) * -1) & (CInt(User.NoHowToDisplay) * -1) _
-            & My.Settings.CheckValue.Substring(3)
+            & My.Settings.CheckValue.PadRight(14, "0"c).Substring(3)
         My.Settings.CheckValue = CheckConfigFile
         SaveConfig()
 
