@@ -29,7 +29,6 @@
         Me.lstMessage.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.lstMessage.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lstMessage.IntegralHeight = False
-        Me.lstMessage.ItemHeight = 12
         Me.lstMessage.Location = New System.Drawing.Point(0, 0)
         Me.lstMessage.Name = "lstMessage"
         Me.lstMessage.Size = New System.Drawing.Size(598, 148)
