@@ -686,39 +686,23 @@ Public Class frmMessage
     End Function
 
     ''' <summary>
-    ''' Selects the line of correction Index and frames its areas on the score, one frame per
-    ''' system when the span crosses a system. The list never keeps the focus, so F9 still
-    ''' reaches fMain.
+    ''' Selects the line of correction Index and frames its areas on the score. The list never
+    ''' keeps the focus, so F9 still reaches fMain.
     ''' </summary>
     Public Sub Display_Correct(ByVal Index As Integer)
         Dim CorrectItem As Correct = CType(colCorrect(CStr(Index)), Correct)
-        Dim FramePen As New Pen(clrlblUbPos, 2)
-        Dim First As Integer
 
         lstMessage.SelectedIndex = LineIndex.IndexOf(Index)
-        With CorrectItem
-            First = .Area1
-            For Area As Integer = .Area1 To .Area2
-                If CurrentArea(Area, "StepFirst") = 1 Then First = Area
-                If Area = .Area2 Or CurrentArea(Area, "StepEnd") = 1 Then
-                    ' The frame lies inside the rectangle Area_ReDraw fills, so clearing the span
-                    ' wipes it.
-                    With Note.Area_Rectangle(First, Area)
-                        flagGraphics.DrawRectangle(FramePen, .X + 1, .Y + 1, .Width - 2, .Height - 2)
-                    End With
-                End If
-            Next
-            DisplayArea1 = .Area1
-            DisplayArea2 = .Area2
-        End With
-        FramePen.Dispose()
+        DisplayArea1 = CorrectItem.Area1
+        DisplayArea2 = CorrectItem.Area2
+        Mark_Span(False)
         fMain.picScore.BackgroundImage = flagScore
         fMain.picScore.Invalidate()
         DisplayIndex = Index
     End Sub
 
     ''' <summary>
-    ''' Removes the frame of the shown correction by repainting its span; with Deselect the list
+    ''' Removes the frame of the shown correction by repainting its areas; with Deselect the list
     ''' line is unselected as well. Returns at once when nothing is shown, since every key and
     ''' mouse press on the score calls it.
     ''' </summary>
@@ -726,7 +710,31 @@ Public Class frmMessage
         If Deselect Then lstMessage.ClearSelected()
         If DisplayIndex = 0 Then Exit Sub
         DisplayIndex = 0
-        Note.Area_ReDraw(DisplayArea1, DisplayArea2)
+        Mark_Span(True)
+    End Sub
+
+    ''' <summary>
+    ''' Walks DisplayArea1..DisplayArea2 one system at a time, since Area_Rectangle covers a span
+    ''' on one system only. Each piece is framed, or with Clear repainted by Area_ReDraw, whose
+    ''' fill is that same rectangle and so wipes exactly the frame.
+    ''' </summary>
+    Private Sub Mark_Span(ByVal Clear As Boolean)
+        Dim FramePen As New Pen(clrlblUbPos, 2)
+        Dim First As Integer = DisplayArea1
+
+        For Area As Integer = DisplayArea1 To DisplayArea2
+            If CurrentArea(Area, "StepFirst") = 1 Then First = Area
+            If Area = DisplayArea2 Or CurrentArea(Area, "StepEnd") = 1 Then
+                If Clear Then
+                    Note.Area_ReDraw(First, Area)
+                Else
+                    With Note.Area_Rectangle(First, Area)
+                        flagGraphics.DrawRectangle(FramePen, .X + 1, .Y + 1, .Width - 2, .Height - 2)
+                    End With
+                End If
+            End If
+        Next
+        FramePen.Dispose()
     End Sub
 
     ''' <summary>Number of corrections in force, i.e. the enabled items of colCorrect.</summary>
