@@ -1,26 +1,61 @@
+Imports System.Reflection
 Imports System.Text.RegularExpressions
 
+<Collection("Module1")>
 Public Class MessageTests
+
+    ''' <summary>
+    ''' Opens the sample exercise and puts two corrections into colCorrect: consecutive fifths of
+    ''' bass and soprano over areas 2-3 (enabled) and a forbidden progression at area 4 (disabled).
+    ''' </summary>
+    Private Sub SampleWithCorrections()
+        TestApp.OpenSample()
+        colCorrect.Clear()
+        AddCorrect(2, 3, 8, 1, 4, True)
+        AddCorrect(4, 4, 3, 0, 0, False)
+        fMain.CorrectDisplay = 0
+    End Sub
+
+    Private Sub AddCorrect(ByVal Area1 As Integer, ByVal Area2 As Integer, ByVal Rule As Short,
+                           ByVal Voice1 As Short, ByVal Voice2 As Short, ByVal Enabled As Boolean)
+        MaxCorrectIndex += 1
+        Dim Item As New Correct With {.Index = MaxCorrectIndex, .Area1 = Area1, .Area2 = Area2, .Rule = Rule,
+                                      .Voice1 = Voice1, .Voice2 = Voice2, .Enabled = Enabled}
+        colCorrect.Add(Item, CStr(Item.Index))
+    End Sub
+
     ''' <summary>
     ''' The pane lists one line per enabled correction, with place, rule text and voices, and
-    ''' CorrectCount (the grade of a saved answer) counts the same items; a disabled one is left out.
+    ''' CorrectCount (which grades a saved answer) counts the same items; a disabled one is left out.
     ''' </summary>
     <Fact>
     Public Sub ReMakeMessageListsEnabledCorrections()
-        colChordLabel.Clear()
-        colCorrect.Clear()
-        colChordLabel.Add(New ChordLabel(1, 1, 1, 1, 0, 10))
-        colChordLabel.Add(New ChordLabel(2, 2, 1, 1, 0, 10))
-        AddCorrect(1, 2, 8, 1, 4, True)
-        AddCorrect(2, 2, 3, 0, 0, False)
-
+        SampleWithCorrections()
         fMessage.ReMake_Message()
-
-        Assert.Equal(New String() {"1小節 1拍: 連続5度です (バス・ソプラノ)"},
-                     fMessage.lstMessage.Items.Cast(Of String)().ToArray())
+        Assert.Equal({"1小節 2拍: 連続5度です (バス・ソプラノ)"}, fMessage.lstMessage.Items.Cast(Of String)().ToArray())
         Assert.Equal(1, fMessage.CorrectCount)
         colCorrect.Clear()
-        colChordLabel.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' F9 on the score selects the next enabled correction and frames its areas; the next F9 finds
+    ''' none left, and the frame and selection go.
+    ''' </summary>
+    <Fact>
+    Public Sub F9FramesTheCorrectionOnTheScoreAndThenClearsIt()
+        SampleWithCorrections()
+        fMessage.ReMake_Message()
+        Dim Frame As Rectangle = Note.Area_Rectangle(2, 3)
+        Dim KeyDown As MethodInfo = GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance)
+
+        KeyDown.Invoke(fMain, {New KeyEventArgs(Keys.F9)})
+        Assert.Equal(0, fMessage.lstMessage.SelectedIndex)
+        Assert.Equal(clrlblUbPos.ToArgb, flagScore.GetPixel(Frame.X + 1, Frame.Y + Frame.Height \ 2).ToArgb)
+
+        KeyDown.Invoke(fMain, {New KeyEventArgs(Keys.F9)})
+        Assert.Equal(-1, fMessage.lstMessage.SelectedIndex)
+        Assert.NotEqual(clrlblUbPos.ToArgb, flagScore.GetPixel(Frame.X + 1, Frame.Y + Frame.Height \ 2).ToArgb)
+        colCorrect.Clear()
     End Sub
 
     ''' <summary>Every StringWord/StringDisplay index written as a literal in src has a text.</summary>
@@ -51,21 +86,5 @@ Public Class MessageTests
     Public Sub ChordNameOfMinorAndUnknownNumbers()
         Assert.Equal("V7", fMessage.ChordName(1031))
         Assert.Equal("", fMessage.ChordName(61))
-    End Sub
-
-    Private Sub AddCorrect(ByVal Area1 As Integer, ByVal Area2 As Integer, ByVal Rule As Short,
-                           ByVal Voice1 As Short, ByVal Voice2 As Short, ByVal Enabled As Boolean)
-        Dim Item As New Correct
-        MaxCorrectIndex += 1
-        With Item
-            .Index = MaxCorrectIndex
-            .Area1 = Area1
-            .Area2 = Area2
-            .Rule = Rule
-            .Voice1 = Voice1
-            .Voice2 = Voice2
-            .Enabled = Enabled
-        End With
-        colCorrect.Add(Item, CStr(Item.Index))
     End Sub
 End Class
