@@ -89,12 +89,12 @@ Partial Public Class dlgNew
                 .RangeTnrL = User.RangeTnrL
                 .RangeBasH = User.RangeBasH
                 .RangeBasL = User.RangeBasL
-                ' OpenFiles licenses a "User_" exercise up to the creator's entry level, so the new
-                ' score is licensed here in the same way.
+                ' OpenFiles licenses a "User_" exercise up to the creator's entry level, and only in
+                ' the CE edition, so the new score is licensed here in the same way.
                 .EntryValue = EntryValue
                 .UnLock = True
             End With
-            IsLicense = True
+            IsLicense = (Application.ProductName = "Desk Top Harmony CE")
             User.FileNumberDefault += 1
         End If
         For ctr1 = 0 To Score.AreaCount
