@@ -18,7 +18,15 @@ Public Class UpdateNoticeTests
         Dim VersionFile As String = IO.Path.Combine(Folder, "dth2", "versionj.txt")
         Dim Server As Process = Process.Start(New ProcessStartInfo("sh", IO.Path.GetFullPath("../../../../stubs/vendor-web/serve.sh") & " " & Folder) With {.UseShellExecute = False})
         Try
-            TestApp.Pump(1500)
+            For Attempt As Integer = 1 To 50
+                Try
+                    Using Probe As New Net.Sockets.TcpClient("127.0.0.1", 80)
+                    End Using
+                    Exit For
+                Catch ex As Net.Sockets.SocketException
+                    TestApp.Pump(200)
+                End Try
+            Next
             DeskTopHarmony2._00.My.MySettings.Default.WebMessage = "Old title"
             DeskTopHarmony2._00.My.MySettings.Default.UpdateDisplay = 0
             IO.File.WriteAllText(VersionFile, "2" & vbLf & "1" & vbLf & "0" & vbLf & "0" & vbLf & "0" & vbLf & "Old title" & vbLf)
