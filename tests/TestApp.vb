@@ -38,7 +38,11 @@ Friend Module TestApp
                     IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "DeskTopHarmony2", "Exercises"), True)
                 Closer.Start()
                 DeskTopHarmony2._00.My.MyProject.Forms.frmBase.Show()
-                Pump(2500)
+                ' TimerStart runs the start-up check once, a second after Load, and then stops.
+                For Attempt As Integer = 1 To 100
+                    Pump(200)
+                    If Not DeskTopHarmony2._00.My.MyProject.Forms.frmBase.TimerStart.Enabled Then Exit For
+                Next
             End If
             Return DeskTopHarmony2._00.My.MyProject.Forms.frmBase
         End Get
