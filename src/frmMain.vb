@@ -1634,9 +1634,9 @@ Public Class frmMain
                 Dim Area As Integer = .Tag
                 If CurrentArea(Area, "PitchNoteCount") > 0 Then
                     ' Worked: growing from 8 to 20 px adds 12, so moving 6 px left and up keeps
-                    ' the label centred.
-                    .Location = New Point(.Left - (PlayButtonheight / 2), .Top - (PlayButtonheight / 2))
-                    .Size = New Size(core, core)
+                    ' the label centred. Moved and grown in one step: under Mono the moved 8 px
+                    ' label left the pointer, and the Leave/Enter pair that followed looped.
+                    .SetBounds(CInt(.Left - (PlayButtonheight / 2)), CInt(.Top - (PlayButtonheight / 2)), core, core)
                     .BackColor = Color.Azure
                     .Image = My.Resources.PlayHS
                 End If
