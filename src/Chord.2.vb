@@ -73,9 +73,6 @@ Partial Public Class Chord
     End Function
 
 
-End Class
-Partial Public Class Chord
-
     ''' <summary>
     ''' The chord table, one row per chord family, written for C as the tonic in both modes:
     ''' root name, quality (see Intervals), Group, Cadenza (1 T, 2 S, 3 D), then one entry per chord
