@@ -12,4 +12,12 @@ Public Class StartTests
         Assert.NotEqual("", b.ToolStripMenuItemExit.Text)
         Assert.Equal(fMessage.StringWord(228), b.ToolStripMenuItemExit.Text)
     End Sub
+
+    <Fact>
+    Public Sub DefaultFolderPanelListsTheShippedSample()
+        TestApp.Base.Select()
+        ' The default edition's work folder at first start, filled from the shipped Exercises.
+        fIO.Build_Panel(DocFolderPath & "\Exercises")
+        Assert.Contains(colIOPanel.Cast(Of Panel)(), Function(p) CStr(p.Tag).EndsWith("Sample1.hmn"))
+    End Sub
 End Class
