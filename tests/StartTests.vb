@@ -15,7 +15,6 @@ Public Class StartTests
 
     <Fact>
     Public Sub DefaultFolderPanelListsTheShippedSample()
-        TestApp.Base.Select()
         ' The default edition's work folder at first start, filled from the shipped Exercises.
         fIO.Build_Panel(DocFolderPath & "\Exercises")
         Assert.Contains(colIOPanel.Cast(Of Panel)(), Function(p) CStr(p.Tag).EndsWith("Sample1.hmn"))
