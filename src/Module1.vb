@@ -1944,11 +1944,12 @@ Module Module1
 
     '3.Location
     Public Sub WebSiteOpen(ByVal Url As String)
-        ' Opens Url by handing it to the shell as a file name. A failure only shows a message box.
+        ' Opens Url by handing it to the desktop's opener, xdg-open. A failure only shows a message box.
         Dim Proc As System.Diagnostics.Process
         Proc = New System.Diagnostics.Process()
 
-        Proc.StartInfo.FileName = Url
+        Proc.StartInfo.FileName = "xdg-open"
+        Proc.StartInfo.Arguments = Url
         Proc.StartInfo.CreateNoWindow = True
 
         'Start

@@ -24,10 +24,10 @@ Partial Public Class frmBase
                     ' 40-character value adds its last 7.
                     Dim command As String = Score.CommentURL.Substring(33)
                     Dim str1 As String = "http://www.music-lessons.example/wasei" + LangFolder(1) + command
-                    ' Starting a process with a web address as the file name opens it in the
-                    ' default browser. Any failure is shown in the message box instead of being
-                    ' thrown.
-                    myProcess.StartInfo.FileName = str1
+                    ' The desktop's opener, xdg-open, opens the web address in the default browser.
+                    ' Any failure is shown in the message box instead of being thrown.
+                    myProcess.StartInfo.FileName = "xdg-open"
+                    myProcess.StartInfo.Arguments = str1
                     myProcess.StartInfo.CreateNoWindow = True
                     Try
                         myProcess.Start()
@@ -57,7 +57,8 @@ Partial Public Class frmBase
     Private Sub HarmonySiteHToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HarmonySiteHToolStripMenuItem.Click
         Dim myProcess As New System.Diagnostics.Process()
         Dim str1 As String = "http://www.music-lessons.example/wasei" + LangFolder(1) + "/wasei.html"
-        myProcess.StartInfo.FileName = str1
+        myProcess.StartInfo.FileName = "xdg-open"
+        myProcess.StartInfo.Arguments = str1
         myProcess.StartInfo.CreateNoWindow = True
         Try
             myProcess.Start()
