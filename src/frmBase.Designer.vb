@@ -623,7 +623,7 @@ Partial Class frmBase
         'ChangeToRestCToolStripMenuItem
         '
         Me.ChangeToRestCToolStripMenuItem.Name = "ChangeToRestCToolStripMenuItem"
-        Me.ChangeToRestCToolStripMenuItem.ShortcutKeyDisplayString = "Ctrl+BS"
+        Me.ChangeToRestCToolStripMenuItem.ShortcutKeyDisplayString = "Shift+BS"
         Me.ChangeToRestCToolStripMenuItem.Size = New System.Drawing.Size(209, 22)
         Me.ChangeToRestCToolStripMenuItem.Text = "ChangeToRest(&C)"
         '

@@ -395,6 +395,7 @@ Public Class frmIO
                         ' The score is cleared and the panel list rebuilt after the file is gone,
                         ' so neither still shows the deleted answer.
                         Score.Bars = 0
+                        Score.AreaCount = 0
                         fMain.picScore.Visible = False
                         Score_Initialize(fMain.picScore, True)
                         fMain.picScore.Visible = True
@@ -510,6 +511,8 @@ Public Class frmIO
                         ' file next.
                         User.WorkFolder = MyFolder
                         SaveFiles(.FileName)
+                        frmBase.lblTitle.Text = MyFile.Name
+                        fIndicator.lblFilePath.Text = Score.FilePath
                         Build_Panel(MyFolder)
                         Return (.FileName)
 
@@ -763,19 +766,19 @@ Public Class frmIO
             ' leaves the current Score untouched.
             If AppInfo.ProductName <> "DeskTopHarmony" Then
                 MsgBox(fMessage.StringWord(325)) '他のアプリケーションで作成されたファイルと思われます。"
-                FileClose()
-                Exit Sub
+                CheckOK = False
+                Exit Try
             End If
 
             If AppInfo.ProductVersion > 2 Then
                 MsgBox(fMessage.StringWord(326))
-                FileClose()
-                Exit Sub
+                CheckOK = False
+                Exit Try
             End If
             If AppInfo.FileVersion > 1 Then
                 MsgBox(fMessage.StringWord(327))
-                FileClose()
-                Exit Sub
+                CheckOK = False
+                Exit Try
             End If
 
             ' From here on the shared Score holds the new file's record, even if a later read

@@ -25,6 +25,8 @@ End Class
 Friend Module TestApp
 
     Friend ReadOnly Dialogs As New List(Of String)
+    ''' <summary>The button that answers the next message box; the boxes after it are cancelled.</summary>
+    Friend NextAnswer As DialogResult = DialogResult.Cancel
     Private WithEvents Closer As New Timer With {.Interval = 100}
 
     Friend ReadOnly Property Base As frmBase
@@ -62,7 +64,8 @@ Friend Module TestApp
             If Box.GetType().Name = "MessageBoxForm" Then
                 Dim Text As FieldInfo = Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Dialogs.Add(If(Text Is Nothing, Box.Text, CStr(Text.GetValue(Box))))
-                Box.Close()
+                Box.DialogResult = NextAnswer
+                NextAnswer = DialogResult.Cancel
             End If
         Next
     End Sub

@@ -38,7 +38,7 @@ Public Class UpdateNoticeTests
             Assert.Equal("New title", b.lblMessage.Text)
             Assert.Equal(Color.Blue, b.lblMessage.ForeColor)
         Finally
-            Process.Start("pkill", "-f ""http.server 80""").WaitForExit()
+            Server.Kill()
             Server.WaitForExit()
         End Try
         ' With no server the check ends in its own Catch and the start goes on, with nothing new
