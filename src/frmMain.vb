@@ -701,7 +701,7 @@ Public Class frmMain
     ''' <summary>
     ''' Arrow, Tab, Back and Space actions run here, and True is returned for each key handled.
     ''' </summary>
-    Protected Overrides Function IsInputKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
+    Protected Shadows Function IsInputKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         With Me.picScore
             If Score.Bars > 0 Then
                 If CurNoteIndex > 0 Then
@@ -790,6 +790,11 @@ Public Class frmMain
             End If
         End With
     End Function
+
+    ' Mono asks IsInputKey twice a key press, .NET Framework once; PreviewKeyDown comes once on both.
+    Private Sub frmMain_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles Me.PreviewKeyDown
+        e.IsInputKey = IsInputKey(e.KeyData)
+    End Sub
 
     ''' <summary>
     ''' Clears the modifier flags read by the click handlers and key handling.
@@ -1521,7 +1526,7 @@ Public Class frmMain
                                             ' centred. Every restore below undoes exactly this.
                                             .Left -= 15
                                             .Width += 30
-                                            .Height = 12
+                                            .Height = 15 ' A whole line of the 9 pt font inside the border: Mono draws no line cut short.
                                             If CurPosIndex > 0 Then
                                                 With collblPos.Item(CurPosIndex)
                                                     ' A width above 8 means the label is still widened;

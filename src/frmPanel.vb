@@ -164,7 +164,8 @@ Public Class frmPanel
     End Sub
 
     Private Sub frmPanel_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
-        Me.Close()
+        ' Under Mono, Close's disposal sends LostFocus again.
+        If Not Disposing Then Me.Close()
     End Sub
 
 End Class
