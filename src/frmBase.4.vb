@@ -114,6 +114,8 @@ Partial Public Class frmBase
             With fControl
                 .TopLevel = False
                 .Parent = SplitContainer3.Panel2
+                ' No caption, as on Windows. Set after Parent, so Mono drops the manager that repaints on each click.
+                .FormBorderStyle = FormBorderStyle.None
                 .Top = 0
                 .Left = 0
                 .Height = IndicatorHeight
@@ -124,6 +126,7 @@ Partial Public Class frmBase
             With fMain
                 .TopLevel = False
                 .Parent = SplitContainer3.Panel2
+                .FormBorderStyle = FormBorderStyle.None
                 ' fMain starts directly below fControl, so fControl's height must be set first.
                 .Top = fControl.Height
                 .Left = 0
@@ -135,6 +138,7 @@ Partial Public Class frmBase
             With fIndicator
                 .TopLevel = False
                 .Parent = SplitContainer3.Panel1
+                .FormBorderStyle = FormBorderStyle.None
                 .Location = New Point(0, 0)
                 .Size = New Size(IndicatorWidth, IndicatorHeight)
                 .Show()
@@ -144,6 +148,7 @@ Partial Public Class frmBase
             With fIO
                 .TopLevel = False
                 .Parent = SplitContainer1.Panel2
+                .FormBorderStyle = FormBorderStyle.None
                 .Location = New Point(0, 0)
                 ' fIO is 10 pixels wider than the indicator, and its inner panel is 10 pixels
                 ' narrower and 18 pixels shorter than fIO.
@@ -154,6 +159,7 @@ Partial Public Class frmBase
             With fChord
                 .TopLevel = False
                 .Parent = SplitContainer3.Panel1
+                .FormBorderStyle = FormBorderStyle.None
                 .Location = New Point(0, IndicatorHeight)
                 ' fChord sits directly under the indicator and takes the rest of the panel's
                 ' height.
@@ -164,6 +170,7 @@ Partial Public Class frmBase
             With fMessage
                 .TopLevel = False
                 .Parent = SplitContainer2.Panel2
+                .FormBorderStyle = FormBorderStyle.None
                 .Location = New Point(0, 0)
                 .Show()
                 ' The size is set after Show here, unlike the other panels.
