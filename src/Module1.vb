@@ -133,7 +133,7 @@ Module Module1
     Public EntryValue As Short
     Public LightEntryValue As Short
     Public BarWidth() As Single
-    Public ScoreBrush As Brush
+    Public ScoreBrush As Brush = Brushes.White
 
     Public Const FreeMode As Short = 0
 

@@ -425,8 +425,8 @@ Public Class frmPrintPreview
         Dim i As Integer
         Try
             For i = 0 To PrintPage
-                FlagPrint(i).Dispose()
                 PrintGrafic(i).Dispose()
+                FlagPrint(i).Dispose()
             Next
         Catch ex As Exception
         End Try
@@ -848,6 +848,9 @@ Public Class frmPrintPreview
     ''' </summary>
     Private Function PaperSize(ByVal IsWidth As Boolean) As Single
         Dim pw, pl, pw_Sman, pl_Sman, pw_s, pl_s As Single
+        ' The kind is read from the paper's name, as Mono gives every CUPS paper Kind Custom.
+        Dim Kind As System.Drawing.Printing.PaperKind
+        [Enum].TryParse(PrintDocument1.DefaultPageSettings.PaperSize.PaperName.Replace(" (JIS)", ""), Kind)
         If Me.ReductionToolStripButton.Checked Then
             pw = A4wx
             pl = A4hx
@@ -859,8 +862,8 @@ Public Class frmPrintPreview
             pw_s = B4w
             pl_s = B4h
         End If
-        If PrintDocument1.PrinterSettings.DefaultPageSettings.Landscape Then
-            Select Case PrintDocument1.DefaultPageSettings.PaperSize.Kind
+        If PrintDocument1.DefaultPageSettings.Landscape Then
+            Select Case Kind
                 Case System.Drawing.Printing.PaperKind.A3
                     pw_Sman = pw * 2
                     pl_Sman = pl
@@ -881,7 +884,7 @@ Public Class frmPrintPreview
                     Return -1
             End Select
         Else
-            Select Case PrintDocument1.DefaultPageSettings.PaperSize.Kind
+            Select Case Kind
                 Case System.Drawing.Printing.PaperKind.A3
                     pw_Sman = pl
                     pl_Sman = pw * 2
@@ -1882,7 +1885,7 @@ Public Class frmPrintPreview
             .Document = PrintDocument1
 
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Select Case .PrinterSettings.DefaultPageSettings.PaperSize.Kind.ToString
+                Select Case .PageSettings.PaperSize.PaperName.Replace(" (JIS)", "")
                     ' Only these four kinds are accepted here, although PaperSize also handles A5.
                     Case "A4", "A3", "B4", "B5"
                         Page_Create(IsEducate)
