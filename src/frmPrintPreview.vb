@@ -1878,7 +1878,7 @@ Public Class frmPrintPreview
     End Sub
 
     Private Sub PageSetToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageSetToolStripButton.Click
-        Dim OldSettings As System.Drawing.Printing.PageSettings = PageSetupDialog1.PageSettings
+        Dim OldPaperSize As System.Drawing.Printing.PaperSize = PrintDocument1.DefaultPageSettings.PaperSize
         With Me.PageSetupDialog1
             'ダイアログを表示する
             .EnableMetric = True
@@ -1892,7 +1892,7 @@ Public Class frmPrintPreview
                         Me.lblPaperSizeToolStrip.Text = .PageSettings.PaperSize.PaperName
                         Me.Width = PaperSize(True) + 60
                     Case Else
-                        .PageSettings.PaperSize = OldSettings.PaperSize
+                        .PageSettings.PaperSize = OldPaperSize
                         MessageBox.Show(fMessage.StringWord(322), fMessage.StringWord(88), MessageBoxButtons.OK)
                 End Select
             End If

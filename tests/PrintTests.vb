@@ -38,4 +38,35 @@ Public Class PrintTests
         Assert.Equal(1, Text.RegularExpressions.Regex.Matches(Pdf, "/Type\s*/Page\b").Count)
         Assert.Contains("/Subtype/Image", Pdf)
     End Sub
+
+    ''' <summary>
+    ''' The preview's page setup refuses a paper other than A4, A3, B4 and B5 (box 322) and gives the
+    ''' document back the paper it had before the dialog, also on a second use in the same preview.
+    ''' </summary>
+    <Fact>
+    Public Sub PageSetupPutsBackARefusedPaper()
+        TestApp.OpenSample()
+        TestApp.Base.StandardPrintToolStripMenuItem.PerformClick()
+        Dim Preview As frmPrintPreview = Application.OpenForms.OfType(Of frmPrintPreview)().Last()
+        Dim Size As ComboBox = GetType(PageSetupDialog).GetField("combobox_size", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Preview.PageSetupDialog1)
+        Dim Paper As String = "A4"
+        ' The page setup dialog is modal; a timer picks the paper and presses its OK button.
+        Dim Accept As New Timer With {.Interval = 200}
+        AddHandler Accept.Tick, Sub()
+                                    For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(F) F.Visible AndAlso F.GetType().Name = "DialogForm").ToList()
+                                        Size.SelectedItem = Paper
+                                        Box.AcceptButton.PerformClick()
+                                    Next
+                                End Sub
+        TestApp.Dialogs.Clear()
+        Accept.Start()
+        Preview.PageSetToolStripButton.PerformClick()
+        Paper = "ANSI A"
+        Preview.PageSetToolStripButton.PerformClick()
+        Accept.Dispose()
+        Preview.Close()
+
+        Assert.Equal({fMessage.StringWord(322)}, TestApp.Dialogs.ToArray())
+        Assert.Equal("A4", Preview.PrintDocument1.DefaultPageSettings.PaperSize.PaperName)
+    End Sub
 End Class
