@@ -318,7 +318,7 @@ Module Module1
                 Case 3
                     NoteName = "Es   Eb   ﾐb   "
                 Case 4
-                    If IsNatural Then NoteName = "E    E    ﾌｧb  " Else NoteName = "Fes  E    ﾌｧb  "
+                    If IsNatural Then NoteName = "E    E    ﾐ    " Else NoteName = "Fes  E    ﾌｧb  "
                 Case 5
                     If IsNatural Then NoteName = "F    F    ﾌｧ   " Else NoteName = "GesesF    ﾌｧ   "
                 Case 6
@@ -339,7 +339,7 @@ Module Module1
         ElseIf UpDown > 0 Then
             Select Case Note12
                 Case 0
-                    If IsNatural Then NoteName = "C    C    ｼ#   " Else NoteName = "His  C    ｼ#   "
+                    If IsNatural Then NoteName = "C    C    ﾄﾞ    " Else NoteName = "His  C    ｼ#   "
                 Case 1
                     NoteName = "Cis  C#   ﾄﾞ#   "
                 Case 2
@@ -669,7 +669,7 @@ Module Module1
                     Exit For
                 End If
                 If ArrayTonality(j) > PitchNumber Then
-                    If ArrayDefaultTonality(j) >= PitchNumber Then Result = j + 17 Else Result = j + 18
+                    If ArrayDefaultTonality(j) >= PitchNumber Then Result = j + 18 Else Result = j + 17
                     Exit For
                 End If
             Next j
@@ -1836,12 +1836,12 @@ Module Module1
         If Not IsChord Then
             ' Clears ledger lines left at this slot. Every line interval between the highest and
             ' lowest allowed positions that lies above the upper staff, below the lower staff, or
-            ' between the staves is painted white in the bitmap and red on screen.
+            ' between the staves is painted white in the bitmap and on screen.
             Do While LowG < EndY
                 If (LowG < BassF_Y1 Or LowG > TrebleG_Y1) _
          Or (LowG > BassF_Y2 And LowG < TrebleG_Y2) Then
                     flagGraphics.DrawLine(Pens.White, lX1, LowG, lX2, LowG)
-                    grf.DrawLine(Pens.Red, lX1, LowG, lX2, LowG)
+                    grf.DrawLine(Pens.White, lX1, LowG, lX2, LowG)
                 End If
                 LowG = LowG + LineInterval
             Loop
@@ -1961,6 +1961,7 @@ Module Module1
             MessageBox.Show(ex.Message, fMessage.StringWord(301), _
              MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        Proc.Dispose()
     End Sub
 
     ' Combine Note 

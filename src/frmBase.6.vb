@@ -35,6 +35,7 @@ Partial Public Class frmBase
                         MessageBox.Show(ex.Message, fMessage.StringWord(301), _
                                         MessageBoxButtons.OK, MessageBoxIcon.Stop)
                     End Try
+                    myProcess.Dispose()
                 Else
                     frmR1.ShowDialog()
                 End If
@@ -66,6 +67,7 @@ Partial Public Class frmBase
             MessageBox.Show(ex.Message, fMessage.StringWord(301), _
                             MessageBoxButtons.OK, MessageBoxIcon.Stop)
         End Try
+        myProcess.Dispose()
     End Sub
     Private Sub NaviToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NaviToolStripMenuItem.Click, NaviToolStripBtn.Click
         Dim F As New frmNavi
