@@ -701,7 +701,8 @@ Public Class Notes2
                 If .TieIndex(Index) > 0 Then
                     'Delete Note Tie
                     Tie.Delete(.TieIndex(Index), Canvas)
-                ElseIf .TieIndexPre(Index) > 0 Then
+                End If
+                If .TieIndexPre(Index) > 0 Then
                     Tie.Delete(.TieIndexPre(Index), Canvas)
                 End If
 
@@ -1243,6 +1244,8 @@ Public Class Notes2
                 ElseIf TieIndexPre > 0 And
                    TieIndex > 0 Then
                     .TieIndex(Tie.NoteIndex1(TieIndexPre)) = 0
+                    Tie.Enabled(TieIndexPre) = False
+                    .TieIndexPre(Index) = 0
                     Tie.Enabled(TieIndex) = False
                     .TieIndex(Index) = 0
                     .TieIndexPre(Tie.NoteIndex2(TieIndex)) = 0
@@ -1478,7 +1481,7 @@ Public Class Notes2
         With cNote
             If .Visible(Index) <> Value Then
                 Canvas = fMain.picScore
-                NoteName = cNote.NotesName(mClickIndex)
+                NoteName = cNote.NotesName(Index)
                 If Value Then
                     LocationX = .LocationX(Index)
                     LocationY = .LocationY(Index)
@@ -1906,6 +1909,7 @@ Public Class Notes2
                 flagGraphics.DrawLine(Pen,
                     X - 9, Y - 1, X + 7, Y - 1)
         End Select
+        Pen.Dispose()
 
     End Sub
 
@@ -2648,7 +2652,7 @@ Exit_Sub:
 
                                         If HalfIndex2 > 0 Then
                                             .PitchNumber(Index2) = .PitchNumber(HalfIndex2)
-                                            .LinkOther(Index2) = HalfIndex2
+                                            .LinkOther(Index2) = .LinkItem(HalfIndex2)
                                         Else
                                             .PitchNumber(Index2) = GetPitchNumber(.Position(Index2), False, cNote(Index2))
                                         End If
@@ -2842,6 +2846,7 @@ Exit_Function:
                        HeightArc, (AreaPaint1 * AreaEnd),
                        (ArrayStep3 * AreaEnd))
         End If
+        Pen.Dispose()
 
         Canvas.BackgroundImage = flagScore
         Canvas.Invalidate()

@@ -80,4 +80,25 @@ Public Class NoteEditTests
             Assert.Contains(Enumerable.Range(0, Shot.Width * Shot.Height), Function(P) Shot.GetPixel(P Mod Shot.Width, P \ Shot.Width).GetBrightness < 0.5)
         End Using
     End Sub
+
+    ''' <summary>Deleting the middle one of three tied soprano notes (a fourth ends the bar) takes away the tie into it too.</summary>
+    <Fact>
+    Public Sub DeletingATiedNoteTakesBothItsTies()
+        EnterNotes(4)
+        Dim First As Integer
+        For Area As Integer = 1 To 4
+            Mouse(MouseButtons.Left, Area)
+            cNote.Voice(CurNoteIndex) = 4
+            If Area = 1 Then First = CurNoteIndex
+        Next
+        For Area As Integer = 1 To 2
+            Mouse(MouseButtons.Left, Area)
+            TestApp.Base.TieToolStripButton.PerformClick()
+        Next
+        Dim Into As Integer = cNote.TieIndex(First)
+        Assert.True(Into > 0 And cNote.TieIndex(CurNoteIndex) > 0)
+        TestApp.Base.DeleteNoteToolStripMenuItem.PerformClick()
+        Assert.False(Tie.Enabled(Into))
+        Assert.Equal(0, cNote.TieIndex(First))
+    End Sub
 End Class
