@@ -277,7 +277,7 @@ Public Class SharpFlat
                             ReturnedNote = "n"
                         ElseIf UpDown > 0 Then
                             ReturnedNote = ""
-                        Else : ReturnedNote = "b"
+                        Else : ReturnedNote = "#"
                         End If
                     Case 1
                         If UpDown < 0 Then
@@ -444,6 +444,7 @@ Public Class SharpFlat
         Else
             MyGraphics.DrawString(StringName, fNote, Color, StringGraphic, StringFormat)
         End If
+        MyGraphics.Dispose()
     End Sub
 
     Public Sub Delete(ByVal Index As Integer, ByVal Canvas As PictureBox)
@@ -710,7 +711,7 @@ Public Class SharpFlat
                 End With
             Next Item
             ' Only the creating path returns the new index; every other path returns 0.
-            HalfInterval = MaxSharpFlatIndex
+            HalfInterval = Value2.Index
         ElseIf Name = "Delete" Then
             ' LinkOctave must be read here, because Delete clears the note's LinkItem through
             ' HalfDisable.
