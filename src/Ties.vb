@@ -224,7 +224,7 @@ Public Class Ties
 
         AreaS(mIndex) = GetAreaNumber(Index1)
         AreaE(mIndex) = GetAreaNumber(Index2)
-        BeginStep(mIndex) = GetSteps(tY1)
+        BeginStep(mIndex) = cNote.Steps(Index1)
 
         Enabled(mIndex) = True
         NoteIndex1(mIndex) = Index1
@@ -363,6 +363,7 @@ Public Class Ties
                 DegreeLength2(Index) = Beta
 
             End If
+            oPen.Dispose()
         Catch ex As Exception
             ' Errors are shown rather than thrown, and the area redraw below still runs. Fields
             ' set before the failure stay stored.
@@ -400,7 +401,7 @@ Public Class Ties
 
         If MultiSteps(Index) Then
             ' Repeats the clipping of the first half before the second half is drawn.
-            Dim rect = New Rectangle(StepWidth + 20 + 1, Y1, Canvas.Width - (StepWidth + 20), H * 2)
+            Dim rect = New Rectangle(StepWidth + 20 + 1, Y1 - H / 2, Canvas.Width - (StepWidth + 20), H * 2)
             g.FillRectangle(Brushes.White, rect)
             flagGraphics.FillRectangle(Brushes.White, rect)
             X1 = X2t(Index)
@@ -414,5 +415,6 @@ Public Class Ties
 
         ' The Graphics from CreateGraphics belongs to this method and must be disposed here.
         g.Dispose()
+        oPen.Dispose()
     End Sub
 End Class
