@@ -124,7 +124,7 @@ Partial Public Class dlgNew
                 Me.nudCorrection.Value = Score.CorrectionLevel
 
                 ' A "User_" prefix is stripped, so the box shows only the part after it.
-                If Score.ID.Substring(0, 5) = "User_" Then
+                If Score.ID.StartsWith("User_") Then
                     Me.txtID.Text = Score.ID.Substring(5)
                 Else
                     Me.txtID.Text = Score.ID
@@ -261,7 +261,7 @@ Partial Public Class dlgNew
                             Next
 
                             For intLoopOuter = srtMajor To srtMajor + 1
-                                Me.TreeViewNodesSet(CShort(intLoopOuter))
+                                If (intLoopOuter = srtMajor + 1) = Me.rbtMajor.Checked Then Me.TreeViewNodesSet(CShort(intLoopOuter))
                             Next
                         Catch excData
                             ' Reports the bad line and keeps loading. The Finally closes the file
