@@ -23,8 +23,11 @@ Partial Public Class frmBase
                     ' FileGet fills User straight from the binary layout of its fields. Adding,
                     ' removing or reordering fields in User changes what an existing User2.cfg
                     ' loads as.
-                    FileGet(fn, User)
-                    FileClose(fn)
+                    Try
+                        FileGet(fn, User)
+                    Finally
+                        FileClose(fn)
+                    End Try
                     If False Then
                         User.LanguageDisplay = 0
                         If User.LanguageMusical = 2 Then
