@@ -26,6 +26,7 @@ Partial Public Class frmBase
                         InfoFile = Application.UserAppDataPath & "\version.txt"
                         Dim InfoNum(4) As Integer
                         Dim reader As New System.IO.StreamReader(InfoFile, System.Text.Encoding.Default)
+                        Try
                         For Id As Integer = 0 To 4
                             ' Each line is converted to Integer implicitly. A non-numeric line
                             ' throws and ends up in the catch below, which skips the rest of the
@@ -33,14 +34,16 @@ Partial Public Class frmBase
                             InfoNum(Id) = reader.ReadLine
                         Next
                         TitleNam = reader.ReadLine
-                        reader.Close()
+                        Finally
+                            reader.Close()
+                            My.Computer.FileSystem.DeleteFile(InfoFile)
+                        End Try
                         If TitleNam <> My.Settings.WebMessage Then
                             str = TitleNam
                             ' A new title resets the counter, and the title itself is shown this
                             ' run through str.
                             My.Settings.UpdateDisplay = 0 'while new message posted, every time show message about update
                         End If
-                        My.Computer.FileSystem.DeleteFile(InfoFile)
                         ' Compares the first four version parts in order, and the first part that
                         ' differs decides. Example: remote 2,1,0,0 against app 2,0,9,9 stops at
                         ' part 1 with 1 > 0, so an update notice follows.
@@ -177,8 +180,8 @@ Partial Public Class frmBase
 
             If str <> "" Then
                 Message(str, Color.Blue, False)
-                ' Storing what was shown makes the next start compare the title against it.
-                My.Settings.WebMessage = str
+                ' Storing the web title makes the next start compare the title against it.
+                My.Settings.WebMessage = TitleNam
             End If
 
         Catch ex As Exception
@@ -187,6 +190,7 @@ Partial Public Class frmBase
             Me.Cursor = Cursors.Default
         End Try
     End Sub
+    Private WorkerCopyError As String = ""
     ''******************** copy Exercises from install directory to docment folder 
     Private Function ExercisesCopy(Item As String) As String
         Dim SubItem As String
@@ -229,6 +233,7 @@ Partial Public Class frmBase
                     WorkerFinish = False
                     '**************Set up event and start splash thread
                     RunWork = False
+                    WorkerCopyError = ""
                     BackgroundWorker1.RunWorkerAsync() 'call back thread copy exercises
                     Dim num As Short = 0, strsplash As String = SplashMessage 'splash message
 
@@ -254,6 +259,7 @@ Partial Public Class frmBase
                             num = 0
                         End If
                     Loop
+                    If WorkerCopyError <> "" Then ExercisesCopy = WorkerCopyError
                 End If
             Else 'folder not exsits copies fail
                 ExercisesCopy = "Not found" '"Not found"
@@ -270,11 +276,12 @@ Partial Public Class frmBase
         RunWork = True
         Try
 
-            ' Errors are swallowed here, so ExercisesCopy returns "" whether or not the copy
-            ' succeeded.
+            ' Errors are passed back through WorkerCopyError, so ExercisesCopy returns the
+            ' message when the copy fails.
             My.Computer.FileSystem.CopyDirectory(SourceFol, DestinationFol, True)
 
         Catch ex As Exception
+            WorkerCopyError = ex.Message
         End Try
         RunWork = False
     End Sub

@@ -6,8 +6,9 @@ Public Class UpdateNoticeTests
 
     ''' <summary>
     ''' The start-up check (VerCheck) against the vendor-host stand-in, stubs/vendor-web/serve.sh,
-    ''' which /etc/hosts points at this machine: a newer version gives notice 423, a new title
-    ''' under the same version is shown in blue, and with no server the start goes on.
+    ''' which /etc/hosts points at this machine: a file that cannot be read is still removed, a
+    ''' newer version gives notice 423, a new title under the same version is shown in blue, and
+    ''' with no server the start goes on.
     ''' </summary>
     <Fact>
     Public Sub StartReadsTheVersionFileFromTheVendorHost()
@@ -27,6 +28,10 @@ Public Class UpdateNoticeTests
                     TestApp.Pump(200)
                 End Try
             Next
+            ' A version file with a line that is no number is still taken away, so the next check
+            ' can fetch the file again.
+            IO.File.WriteAllText(VersionFile, "x" & vbLf)
+            VerCheck.Invoke(b, Nothing)
             DeskTopHarmony2._00.My.MySettings.Default.WebMessage = "Old title"
             DeskTopHarmony2._00.My.MySettings.Default.UpdateDisplay = 0
             IO.File.WriteAllText(VersionFile, "2" & vbLf & "1" & vbLf & "0" & vbLf & "0" & vbLf & "0" & vbLf & "Old title" & vbLf)
