@@ -17,6 +17,7 @@ Partial Public Class frmBase
                     With CType(colNotes(i), clsNotes)
                         If .Enabled(i) And .Voice(i) = 0 And .PitchNumber(i) > 0 Then
                             MessageBox.Show(fMessage.StringWord(477), fMessage.StringWord(301), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            Me.Cursor = Cursors.Default
                             Exit Sub
                         End If
                     End With
