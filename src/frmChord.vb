@@ -35,6 +35,7 @@ Public Class frmChord
     ''' </summary>
     Dim aryOrderColor(9) As Short
     Dim SlideWidth As Short = 12
+    Dim LegendFont As Drawing.Font
     ''' <summary>
     ''' Above 0 it is the next colViewNote index to play; at 0 and below it counts the silent tail.
     ''' </summary>
@@ -961,7 +962,8 @@ Public Class frmChord
                     .AutoSize = False
                     .Location = New Point(Index * Width, 16)
                     .Size = New Size(Width, 16)
-                    .Font = New Drawing.Font(.Font.Name, 7)
+                    If LegendFont Is Nothing Then LegendFont = New Drawing.Font(.Font.Name, 7)
+                    .Font = LegendFont
                     .Text = LabelText
                     .Show()
                 End With
@@ -981,7 +983,7 @@ Public Class frmChord
 
     Sub OnePlay()
         ' Playback needs both notes and a chord name on the label.
-        If (colChordNote.Count > 0) And (ToolStriplblName.Text <> "") Then
+        If (colChordNote.Count > 0) And (colViewNote.Count > 0) And (ToolStriplblName.Text <> "") Then
             PlayCount = 1
             TimerPlay.Interval = 50
             TimerPlay.Enabled = True
