@@ -47,12 +47,15 @@ Public Class frmControl
     End Sub
 
     ''' <summary>
-    ''' Runs on a thread-pool thread. PlayNote's text and scroll updates go through the Set helpers,
-    ''' which marshal to the UI thread.
+    ''' Runs on a thread-pool thread and hands each step to the UI thread, where PlayNote runs.
     ''' </summary>
     Private Sub TimerProc(ByVal state As Object)
-        PlayNote()
+        If Me.IsHandleCreated Then Me.BeginInvoke(New MethodInvoker(AddressOf PlayNoteIfStarted))
 
+    End Sub
+
+    Private Sub PlayNoteIfStarted()
+        If StartFlag Then PlayNote()
     End Sub
 
 #Region "Music Play Events"
@@ -129,7 +132,7 @@ Public Class frmControl
                 End If
 
                 With frmBase
-                    .PrgBar.Maximum = AreaCount
+                    .PrgBar.Maximum = Score.Bars * Score.TimeSignature_Upper * Score.Resolution
                     .PrgBar.Minimum = 0
                     .PrgBar.Value = 0
                     .PrgBar.Visible = True
@@ -221,7 +224,8 @@ Public Class frmControl
                 If StartArea > 1 Then
                     ' When starting mid-score, PosColor must hold the colour of the label before
                     ' the start, because each step restores that label with PosColor.
-                    Me.PosColor = colPosColor(StartArea - 1)
+                    Dim lblStart As Label = collblPos(StartArea - 1)
+                    Me.PosColor = lblStart.BackColor
                 End If
 
                 ' This is the length of one area in milliseconds. At 120 BPM and Resolution 4 it
@@ -397,6 +401,7 @@ Public Class frmControl
 #Region "Form Events"
 
     Private Sub frmControl_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        Threadtimer.Dispose()
         Call midi_end()
     End Sub
 
@@ -707,8 +712,8 @@ Public Class frmControl
         midi_ProgramChange(nudProgramChange.Value)
         Score.Instruments = CShort(nudProgramChange.Value)
         ' Programs form 16 families of 8, so program 25 selects index 3.
-        ' cmbInst_SelectedIndexChanged sets the program back to index * 8, so these two handlers
-        ' feed each other.
+        ' cmbInst_SelectedIndexChanged keeps the program when it already lies in the chosen
+        ' family.
         cmbInst.SelectedIndex = CLng(nudProgramChange.Value) \ 8
         fMain.Select()
     End Sub
@@ -781,7 +786,7 @@ Public Class frmControl
 
     Private Sub cmbInst_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbInst.SelectedIndexChanged
         ' Choosing a family selects its first program; for example, index 3 gives 24.
-        nudProgramChange.Value = cmbInst.SelectedIndex * 8
+        If CLng(nudProgramChange.Value) \ 8 <> cmbInst.SelectedIndex Then nudProgramChange.Value = cmbInst.SelectedIndex * 8
         fMain.Select()
     End Sub
 

@@ -9,7 +9,8 @@ Public Class PaneTests
 
     ''' <summary>
     ''' Every control of the control bar lies in its client area; the instrument picked there and the
-    ''' soloed soprano, alone, reach the MIDI device.
+    ''' soloed soprano, alone, reach the MIDI device; a typed program is kept, and playing from the
+    ''' trailing silence ends at once.
     ''' </summary>
     <Fact>
     Public Sub ControlBarPicksTheInstrumentAndPlaysTheSoloVoice()
@@ -30,6 +31,20 @@ Public Class PaneTests
         Dim Sent() As String = IO.File.ReadAllText(Log).Substring(Start).Split(ControlChars.Lf)
         Assert.Contains("C0 10 00", Sent)
         Assert.Equal({"90 48 64"}, Sent.Where(Function(Line) Line.StartsWith("90")))
+        ' A program typed in another family stays as typed.
+        fControl.nudProgramChange.Value = 25
+        Assert.Equal(25, CInt(Score.Instruments))
+        ' Play from the last area when areas 3 and 4 are silent, past the areas that sound.
+        For Area As Integer = 3 To 4
+            For Each Index As Integer In colAreaNotesIndex(Area)
+                cNote.Voice(Index) = 0
+            Next
+        Next
+        Dim Before As Color = collblPos(3).BackColor
+        fControl.Play_Music(4)
+        TestApp.Pump(1000)
+        Assert.False(fIndicator.lblPlay.Visible)
+        Assert.Equal(Before, collblPos(3).BackColor)
     End Sub
 
     <Fact>
