@@ -211,6 +211,7 @@ Public Class frmDownload
 
         rbtAll.Checked = True
 
+        Try
         'サーバーからデータを得る
         My.Computer.Network.DownloadFile(ftpFol & "/pathtitle.txt", _
                 DocFolderPath & "\pathtitle.txt" _
@@ -223,6 +224,9 @@ Public Class frmDownload
         Loop
         objReader.Close()
         My.Computer.FileSystem.DeleteFile(DocFolderPath & "\pathtitle.txt")
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, fMessage.StringDisplay(43))
+        End Try
 
     End Sub
 
