@@ -4,6 +4,7 @@ Public Class frmMain
     Dim DownX, CorrectArea As Integer
     Dim IsShift, IsCtrl, IsAlt As Boolean
     Dim StartX, StartY As Integer
+    Dim ChordFontLarge, ChordFontSmall As Font
 
     ''' <summary>
     ''' Returns one field of the nearest earlier area that is visible and has notes. Parm 0 gives
@@ -436,7 +437,8 @@ Public Class frmMain
                             ' Worked: default width 20 at left 100 becomes width 40 at left 90,
                             ' centred on the old place.
                             .Left = .DefaultLeft - .DefaultWidth / 2
-                            .Font = New Font(Me.Font.Name, Single.Parse(9))
+                            If ChordFontLarge Is Nothing Then ChordFontLarge = New Font(Me.Font.Name, Single.Parse(9))
+                            .Font = ChordFontLarge
                             If CurrentArea(.Area, "PitchNoteCount") = 4 Then
                                 ' Green overrides the colour GetAreaChord has just set.
                                 ' ChordLabel_MouseLeave restores CheckForeColor.
@@ -463,7 +465,8 @@ Public Class frmMain
                 With ChordLabel
                     .Left = .DefaultLeft
                     .Width = .DefaultWidth
-                    .Font = New Font(Me.Font.Name, Single.Parse(8))
+                    If ChordFontSmall Is Nothing Then ChordFontSmall = New Font(Me.Font.Name, Single.Parse(8))
+                    .Font = ChordFontSmall
                     ' An unchosen chord name stays only while DisplayChord is on or the current
                     ' note is in this area, the same rule CheckNotePitch uses.
                     If .ChordIndex = 0 Then
@@ -514,6 +517,7 @@ Public Class frmMain
                 .Tag = 0
                 .ForeColor = Color.Green
                 .ChordIndex = 0
+                .Text = ""
             End If
             ' A clean check schedules the timed correction for this area.
             If CheckNotePitch(.Area) Then
@@ -1166,6 +1170,7 @@ Public Class frmMain
         Dim p As New Pen(BorderColor, Width)
         flagGraphics.FillRectangle(BackColor, rectangle)
         flagGraphics.DrawRectangle(p, rectangle2)
+        p.Dispose()
     End Sub
 
     ''' <summary>
@@ -1247,6 +1252,7 @@ Public Class frmMain
             End If
             .Area_ReDraw(Area)
         End With
+        Font.Dispose()
     End Sub
 
     Function MoveCurrent(ByVal Direction As Short) As Integer
@@ -1386,7 +1392,7 @@ Public Class frmMain
                                         If CreatorsID(Score.Copyright) Then
                                             Note.SetCurrentNote(NoteIndex)
                                         Else
-                                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(NoteIndex, 0, CurArea), NoteIndex, 0)
+                                            cSharpFlat.HalfInterval(cSharpFlat.HalfNote(NoteIndex, 0, cNote(NoteIndex)), NoteIndex, 0)
                                         End If
                                     End If
                                 Else
@@ -1799,7 +1805,7 @@ Public Class frmMain
                 Dim ToolStripMenuItem As New ToolStripMenuItem
                 ToolStripMenuItem.Text = Message.StringDisplay(70)
                 ToolStripMenuItem.Tag = "Lock"
-                BreakContextMenuStrip.Items.Clear()
+                If CheckMenuStrip = 0 Then BreakContextMenuStrip.Items.Clear()
                 BreakContextMenuStrip.Items.Add(ToolStripMenuItem)
                 AddHandler ToolStripMenuItem.Click, AddressOf BreakToolStripMenuItem_Click
                 CheckMenuStrip += 1

@@ -52,6 +52,14 @@ Public Class ScoreTests
         fControl.nudChordAssistant.Value = 0
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(colChordLabel(1), {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
         Assert.NotEqual(0, CType(colChordBox(1), ChordBox).Items.Count)
+        ' On the sample, a chord chosen there names the label, and the blank entry clears the name.
+        TestApp.OpenSample()
+        Dim Box As ChordBox = colChordBox(1), First As ChordLabel = colChordLabel(1)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(First, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+        Box.SelectedIndex = 1 : fMain.ChordBox_DropDownClosed(Box, EventArgs.Empty)
+        Assert.NotEqual("", First.Text)
+        Box.SelectedIndex = 0 : fMain.ChordBox_DropDownClosed(Box, EventArgs.Empty)
+        Assert.Equal("", First.Text)
     End Sub
 
     <Fact>
