@@ -36,7 +36,7 @@ Public Class frmNavi
         ' Names longer than three characters are stage, bass, edition or plain names. Shorter ones
         ' are a letter prefix and a number, for example "b12".
         If Item.Length > 3 Then
-            If Item.Substring(0, 5) = "Stage" Then
+            If Item.StartsWith("Stage") Then
                 strWord = fMessage.StringWord(33) & Item.Substring(5)
             Else
                 Select Case Item
@@ -263,6 +263,7 @@ Public Class frmNavi
                     Next
                 End If
             Next
+            AddHandler TabControl1.SelectedIndexChanged, AddressOf Set_Pages
             With fMessage
                 BtnClose.Text = .StringDisplay(21)          '閉じる
                 lblLink.Text = .StringWord(415)         'ライセンスキーを取得
@@ -313,6 +314,7 @@ Public Class frmNavi
             bolOpen = True      '作成完了
 
         Catch ex As Exception
+            bolOpen = True      '作成完了
             MessageBox.Show(ex.Message,
                             fMessage.StringWord(301),
                             MessageBoxButtons.OK)
