@@ -450,7 +450,7 @@ Public Class frmPrintPreview
             Dim s_key As Short
             Dim ChNumCA As Integer
             Dim CurBar As Integer
-            Dim uc As clsNotes
+            Dim PrintNote As clsNotes
             Dim Canvas As System.Windows.Forms.PictureBox
             Dim NotesLeft As Single
             Dim NotesTop As Single
@@ -486,8 +486,8 @@ Public Class frmPrintPreview
                     Return False
                 End If
                 For CurBar = 1 To colNotes.Count
-                    uc = colNotes(CurBar)
-                    With uc
+                    PrintNote = colNotes(CurBar)
+                    With PrintNote
 
                         NotesLeft = NPositionX(.Area(CurBar)) + .Slide(CurBar)
 
@@ -953,14 +953,14 @@ Public Class frmPrintPreview
     Private Function New_Score(ByVal Education As Boolean) As Boolean
         Dim bn As Short
         Dim sec As Short
-        Dim uc As New Size
+        Dim ScoreSize As New Size
         Dim ScoreHeight As Integer
         Dim ScoreWidth As Integer
         Dim valueTextFont As System.Drawing.Font
 
-        uc = Score_Size()
-        ScoreHeight = uc.Height
-        ScoreWidth = uc.Width
+        ScoreSize = Score_Size()
+        ScoreHeight = ScoreSize.Height
+        ScoreWidth = ScoreSize.Width
 
         Dim PaperHeight As Integer = PaperSize(True)
         Dim PaperWidth As Integer = PaperSize(False)
@@ -996,7 +996,7 @@ Public Class frmPrintPreview
         Dim i As Integer
         Dim col As Integer
         Dim row As Integer
-        Dim asd As Integer
+        Dim SystemLine As Integer
         Dim eduLine As Integer
         Dim barbanum As Integer
         Dim nv As Integer
@@ -1055,8 +1055,8 @@ Public Class frmPrintPreview
         PStepCount = (Score.Bars - 1) \ stepChord + 1
 
         Dim barsForStep(PStepCount) As Short
-        For asd = 1 To PStepCount
-            barsForStep(asd) = stepChord
+        For SystemLine = 1 To PStepCount
+            barsForStep(SystemLine) = stepChord
         Next
 
         ' Surplus slots are taken one at a time from the last system backwards, so an earlier
@@ -1097,11 +1097,11 @@ Public Class frmPrintPreview
         Dim countstep As Short = PStepCount
         ' Full pages get ScoreHeightStep systems and the last page gets the remainder. Example: 4
         ' systems at 3 per page give 3, 1.
-        For asd = 0 To PrintPage
+        For SystemLine = 0 To PrintPage
             If countstep > ScoreHeightStep Then
-                PrintPageLine(asd) = ScoreHeightStep
+                PrintPageLine(SystemLine) = ScoreHeightStep
             Else
-                PrintPageLine(asd) = countstep
+                PrintPageLine(SystemLine) = countstep
                 Exit For
             End If
             countstep -= ScoreHeightStep
@@ -1122,9 +1122,9 @@ Public Class frmPrintPreview
         ReDim NPositionY(Score.AreaCount)
 
         For cImg = 0 To PrintPage
-            Dim jo As New PictureBox
-            With jo
-                Me.Controls.Add(jo)
+            Dim PagePic As New PictureBox
+            With PagePic
+                Me.Controls.Add(PagePic)
                 .Parent = Me.pnlPrint
                 .Width = PaperHeight
                 .Height = PaperWidth
@@ -1141,7 +1141,7 @@ Public Class frmPrintPreview
                 .Show()
 
             End With
-            colPicPrint.Add(jo)
+            colPicPrint.Add(PagePic)
 
             FlagPrint(cImg) = New System.Drawing.Bitmap(PaperHeight, PaperWidth)
             PrintGrafic(cImg) = Graphics.FromImage(FlagPrint(cImg))
@@ -1156,7 +1156,7 @@ Public Class frmPrintPreview
             Dim y1 As Single                   'barline end y
             Dim MaeRec, CurStaffEnd As Single
 
-            For asd = 1 To PrintPageLine(cImg)
+            For SystemLine = 1 To PrintPageLine(cImg)
                 For eduLine = 1 To ste_number
                     For col = 1 To 2    'B-G
                         For row = 1 To 5  'Y-B
@@ -1174,7 +1174,7 @@ Public Class frmPrintPreview
                     stepMaele = stepMaele + PStepBottom + PStepTop
                     ymae = stepMaele
                 Next eduLine
-            Next asd
+            Next SystemLine
 
             maeY = PLeftMargin + PScoreLeftMargin
             SakiY = PLeftMargin + PScoreLeftMargin
@@ -1191,35 +1191,35 @@ Public Class frmPrintPreview
             Dim clefAdjust As Single = PClefWidth + PHalfWidth * Math.Abs(Score.Tonality(1))
 
             If cImg = 0 Then
-                ' Bar width is the usable staff length divided by the system's bar count. asd +
+                ' Bar width is the usable staff length divided by the system's bar count. SystemLine +
                 ' cImg * ScoreHeightStep turns a page-local system into the global system number.
                 PBarWidth(1) = (stepx_width - clefSpace) / barsForStep(1)
-                For asd = 2 To PrintPageLine(cImg)
-                    PBarWidth(asd) = (stepx_width - clefAdjust) / barsForStep(asd + cImg * ScoreHeightStep)
+                For SystemLine = 2 To PrintPageLine(cImg)
+                    PBarWidth(SystemLine) = (stepx_width - clefAdjust) / barsForStep(SystemLine + cImg * ScoreHeightStep)
                 Next
             Else
-                For asd = 1 To PrintPageLine(cImg)
-                    PBarWidth(asd) = (stepx_width - clefAdjust) / barsForStep(asd + cImg * ScoreHeightStep)
+                For SystemLine = 1 To PrintPageLine(cImg)
+                    PBarWidth(SystemLine) = (stepx_width - clefAdjust) / barsForStep(SystemLine + cImg * ScoreHeightStep)
                 Next
             End If
 
-            For asd = 1 To PrintPageLine(cImg)
+            For SystemLine = 1 To PrintPageLine(cImg)
 
                 ' Note spacing is recomputed per system so the areas fill each bar; the 0.5
                 ' matches the half-width padding in stepSpace. This overwrites the text-box value.
                 ' After layout, PNoteWidth holds the last system's spacing, which is what
                 ' Page_Create and Draw_Tie read.
-                PNoteWidth = PBarWidth(asd) / (CurTimeSignature_Upper + 0.5)
-                PNotesPositionY(asd) = y1 + 16
+                PNoteWidth = PBarWidth(SystemLine) / (CurTimeSignature_Upper + 0.5)
+                PNotesPositionY(SystemLine) = y1 + 16
                 MaeRec = y2
                 CurStaffEnd = y1
                 ' A system with n bars has n + 1 barlines. barbanum 0 is the opening line, and
                 ' Chordnx shifts it by the clef and key signature width.
-                For barbanum = 0 To barsForStep(asd + cImg * ScoreHeightStep)
+                For barbanum = 0 To barsForStep(SystemLine + cImg * ScoreHeightStep)
                     y2 = MaeRec
                     y1 = CurStaffEnd
                     If barbanum = 0 Then
-                        If asd = 1 And cImg = 0 Then
+                        If SystemLine = 1 And cImg = 0 Then
                             Chordnx = clefSpace
                         Else
                             Chordnx = clefAdjust
@@ -1232,7 +1232,7 @@ Public Class frmPrintPreview
                         ' the second pass adds exactly one EduHeight.
                         y2 += EduHeight * (eduLine - 1)
                         y1 += EduHeight * (eduLine - 1)
-                        If cImg = PrintPage And asd = PrintPageLine(cImg) And barbanum = barsForStep(asd + cImg * ScoreHeightStep) Then
+                        If cImg = PrintPage And SystemLine = PrintPageLine(cImg) And barbanum = barsForStep(SystemLine + cImg * ScoreHeightStep) Then
                             If Score.Bars < 6 Then
                                 PrintGrafic(cImg).DrawLine(Pens.Black, maeY, y2, SakiY, y1)
                                 PrintGrafic(cImg).DrawLine(Pens.Black, maeY - 5, y2, SakiY - 5, y1)
@@ -1256,7 +1256,7 @@ Public Class frmPrintPreview
                             ' The number printed 25 above the system start is bn + 1, the bar that
                             ' begins there. The first system of page one gets no number.
                             If cImg = 0 Then
-                                If asd > 1 And barbanum = 0 And eduLine = 1 Then
+                                If SystemLine > 1 And barbanum = 0 And eduLine = 1 Then
                                     PrintGrafic(cImg).DrawString(CStr(bn + 1), valueTextFont, Brushes.Black, maeY + 15 - PTimeSigWidth, y2 - 25)
                                 End If
                             Else
@@ -1269,11 +1269,11 @@ Public Class frmPrintPreview
                             ' the areas across the whole score from 1, and area positions come
                             ' only from the first copy. Example: a barline at 100, no clef offset
                             ' and note width 40 give area centres 130, 170, 210 and 250.
-                            If barbanum <> barsForStep(asd + cImg * ScoreHeightStep) And eduLine = 1 Then
+                            If barbanum <> barsForStep(SystemLine + cImg * ScoreHeightStep) And eduLine = 1 Then
                                 bn = bn + 1
                                 For nv = 1 To CurTimeSignature_Upper
                                     sec = sec + 1
-                                    PNotesPositionX(asd, barbanum + 1, nv) = (maeY + Chordnx + PNoteWidth * 3 / 4) + (PNoteWidth * (nv - 1))
+                                    PNotesPositionX(SystemLine, barbanum + 1, nv) = (maeY + Chordnx + PNoteWidth * 3 / 4) + (PNoteWidth * (nv - 1))
                                     NPositionX(sec) = (maeY + Chordnx + PNoteWidth * 3 / 4) + (PNoteWidth * (nv - 1))
                                     ' NPositionY lies 16 above the upper staff's top line; callers
                                     ' add 64 to reach a point inside the system.
@@ -1285,16 +1285,16 @@ Public Class frmPrintPreview
                     Next eduLine
                     ' The clef offset added at barbanum 0 shifts every later barline in the
                     ' system.
-                    maeY += PBarWidth(asd) + Chordnx
-                    SakiY += PBarWidth(asd) + Chordnx
+                    maeY += PBarWidth(SystemLine) + Chordnx
+                    SakiY += PBarWidth(SystemLine) + Chordnx
                 Next barbanum
                 maeY = PLeftMargin + PScoreLeftMargin
                 SakiY = PLeftMargin + PScoreLeftMargin
                 ' The next system's top is one system height per earlier system, doubled in
                 ' education mode.
-                y2 = PTopMargin + Header + (pStepHeight + EduHeight * (ste_number - 1)) * asd + PStepTop
+                y2 = PTopMargin + Header + (pStepHeight + EduHeight * (ste_number - 1)) * SystemLine + PStepTop
                 y1 = y2 + pStepHeight - PStepBottom - PStepTop
-            Next asd
+            Next SystemLine
 
             For eduLine = 1 To ste_number
                 Dim TimeSig_Font_u As New Font("mfont3", 120)
@@ -1334,7 +1334,7 @@ Public Class frmPrintPreview
                     kigou = "b"
                 End If
 
-                For asd = 1 To PrintPageLine(cImg)
+                For SystemLine = 1 To PrintPageLine(cImg)
                     For tpt = 1 To 2
                         ' Key-signature accidentals move 4 pixels (half a line interval) per unit.
                         ' For sharps, (4 * i + 1) Mod 7 gives 5, 2, 6, 3, 0, 4, 1 for i = 1 to 7;
@@ -1344,9 +1344,9 @@ Public Class frmPrintPreview
 
                             posx = PLeftMargin + PClefWidth + (PHalfWidth * (i - 1))
                             If Score.Tonality(0) > 0 Then
-                                PosY = GetScoreY((tpt * 2 - 1), asd, Education) + (8 * (tpt - 1)) + 20.0 + 3 - 4 * ((4 * i + 1) Mod 7) - 2 - ((tpt - 1) * 1) + EduHeight * (eduLine - 1)
+                                PosY = GetScoreY((tpt * 2 - 1), SystemLine, Education) + (8 * (tpt - 1)) + 20.0 + 3 - 4 * ((4 * i + 1) Mod 7) - 2 - ((tpt - 1) * 1) + EduHeight * (eduLine - 1)
                             Else
-                                PosY = GetScoreY((tpt * 2 - 1), asd, Education) + (8 * (tpt - 1)) + 8 - 1 + 4 * ((4 * i - 1) Mod 7) - ((tpt - 1) * 1) - 2 + EduHeight * (eduLine - 1)
+                                PosY = GetScoreY((tpt * 2 - 1), SystemLine, Education) + (8 * (tpt - 1)) + 8 - 1 + 4 * ((4 * i - 1) Mod 7) - ((tpt - 1) * 1) - 2 + EduHeight * (eduLine - 1)
                             End If
 
                             codeRect = New Rectangle(posx, PosY, 0, 0)
@@ -1433,8 +1433,8 @@ Public Class frmPrintPreview
             End If
             ' Printing reads BackgroundImage back from each PictureBox, so this bitmap is exactly
             ' what goes to the printer.
-            jo.BackgroundImage = FlagPrint(cImg)
-            jo.Invalidate()
+            PagePic.BackgroundImage = FlagPrint(cImg)
+            PagePic.Invalidate()
         Next
         Return True
     End Function
@@ -1588,9 +1588,9 @@ Public Class frmPrintPreview
         ReDim NPositionY(Score.AreaCount)
 
         For cImg = 0 To PrintPage
-            Dim jo As New PictureBox
-            With jo
-                Me.Controls.Add(jo)
+            Dim PagePic As New PictureBox
+            With PagePic
+                Me.Controls.Add(PagePic)
                 .Parent = Me.pnlPrint
                 .Width = PaperHeight
                 .Height = PaperWidth
@@ -1603,7 +1603,7 @@ Public Class frmPrintPreview
                 .Show()
 
             End With
-            colPicPrint.Add(jo)
+            colPicPrint.Add(PagePic)
 
             FlagPrint(cImg) = New System.Drawing.Bitmap(PaperHeight, PaperWidth)
             PrintGrafic(cImg) = Graphics.FromImage(FlagPrint(cImg))
@@ -1839,7 +1839,7 @@ Public Class frmPrintPreview
                     PrintGrafic(cImg).DrawString(strCopyright, TimeSig_Font_l_dr, Brushes.Black, codeRect_l_dr, s_font)
                 End If
             End If
-            jo.BackgroundImage = FlagPrint(cImg)
+            PagePic.BackgroundImage = FlagPrint(cImg)
         Next
         Return PrintPage
     End Function
