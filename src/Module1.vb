@@ -1784,10 +1784,10 @@ Module Module1
         ' lines disappear on the next repaint; only the white lines go into the bitmap behind
         ' flagGraphics. For a Sender named "picChord", X is used as is and the clearing pass is
         ' skipped.
-        Dim BassF_Y1 As Single
-        Dim BassF_Y2 As Single
-        Dim TrebleG_Y2 As Single
         Dim TrebleG_Y1 As Single
+        Dim TrebleG_Y2 As Single
+        Dim BassF_Y2 As Single
+        Dim BassF_Y1 As Single
         Dim lX1 As Single
         Dim lX2 As Single
         Dim EndY As Single
@@ -1815,10 +1815,10 @@ Module Module1
 
         Steps = GetSteps(Y)
 
-        BassF_Y1 = GetScoreY(1, CShort(Steps))
-        BassF_Y2 = GetScoreY(2, CShort(Steps))
-        TrebleG_Y2 = GetScoreY(3, CShort(Steps))
-        TrebleG_Y1 = GetScoreY(4, CShort(Steps))
+        TrebleG_Y1 = GetScoreY(1, CShort(Steps))
+        TrebleG_Y2 = GetScoreY(2, CShort(Steps))
+        BassF_Y2 = GetScoreY(3, CShort(Steps))
+        BassF_Y1 = GetScoreY(4, CShort(Steps))
 
         If IsChord Then
             lX1 = X - 10
@@ -1838,8 +1838,8 @@ Module Module1
             ' lowest allowed positions that lies above the upper staff, below the lower staff, or
             ' between the staves is painted white in the bitmap and on screen.
             Do While LowG < EndY
-                If (LowG < BassF_Y1 Or LowG > TrebleG_Y1) _
-         Or (LowG > BassF_Y2 And LowG < TrebleG_Y2) Then
+                If (LowG < TrebleG_Y1 Or LowG > BassF_Y1) _
+         Or (LowG > TrebleG_Y2 And LowG < BassF_Y2) Then
                     flagGraphics.DrawLine(Pens.White, lX1, LowG, lX2, LowG)
                     grf.DrawLine(Pens.White, lX1, LowG, lX2, LowG)
                 End If
@@ -1852,25 +1852,25 @@ Module Module1
         ' rounded down. Worked: position 7 draws (11 − 7) \ 2 = 2 lines below the lower staff, and
         ' position 21 draws 1 above it. Lines sit 1 px above the computed Y (PointY).
         If Position < 11 Then
-            LowG = TrebleG_Y1 + LineInterval - PointY
+            LowG = BassF_Y1 + LineInterval - PointY
             For l = 1 To (11 - Position) \ 2
                 grf.DrawLine(Pens.Black, lX1, LowG, lX2, LowG)
                 LowG += LineInterval
             Next l
         ElseIf Position > 49 Then
-            LowG = BassF_Y1 - LineInterval - PointY
+            LowG = TrebleG_Y1 - LineInterval - PointY
             For l = 1 To (Position - 49) \ 2
                 grf.DrawLine(Pens.Black, lX1, LowG, lX2, LowG)
                 LowG -= LineInterval
             Next l
         ElseIf Position < 41 And Position >= 35 Then
-            LowG = BassF_Y2 + LineInterval - PointY
+            LowG = TrebleG_Y2 + LineInterval - PointY
             For l = 1 To (41 - Position) \ 2
                 grf.DrawLine(Pens.Black, lX1, LowG, lX2, LowG)
                 LowG += LineInterval
             Next l
         ElseIf Position > 19 And Position <= 28 Then
-            LowG = TrebleG_Y2 - LineInterval - PointY
+            LowG = BassF_Y2 - LineInterval - PointY
             For l = 1 To (Position - 19) \ 2
                 grf.DrawLine(Pens.Black, lX1, LowG, lX2, LowG)
                 LowG -= LineInterval
@@ -1884,10 +1884,10 @@ Module Module1
     Public Sub SubLine(ByVal Sender As PictureBox, ByVal Index As Integer)
         ' Draws the ledger lines of a stored note into the bitmap behind flagGraphics, using the
         ' same counts as the preview. Rests (pitch 0 or less) get none. Sender is not used.
-        Dim BassF_Y1 As Single
-        Dim BassF_Y2 As Single
-        Dim TrebleG_Y2 As Single
         Dim TrebleG_Y1 As Single
+        Dim TrebleG_Y2 As Single
+        Dim BassF_Y2 As Single
+        Dim BassF_Y1 As Single
         Dim l As Short
         Dim Position As Short
         Dim lX As Single
@@ -1905,34 +1905,34 @@ Module Module1
             lX = cNote.LocationX(Index)
             NoteY = cNote.LocationY(Index)
             Steps = GetSteps(NoteY)
-            BassF_Y1 = GetScoreY(1, CShort(Steps))
-            BassF_Y2 = GetScoreY(2, CShort(Steps))
-            TrebleG_Y2 = GetScoreY(3, CShort(Steps))
-            TrebleG_Y1 = GetScoreY(4, CShort(Steps))
+            TrebleG_Y1 = GetScoreY(1, CShort(Steps))
+            TrebleG_Y2 = GetScoreY(2, CShort(Steps))
+            BassF_Y2 = GetScoreY(3, CShort(Steps))
+            BassF_Y1 = GetScoreY(4, CShort(Steps))
 
             lX1 = lX - 10
             lX2 = lX + 9
 
             If Position < 11 Then
-                lY = TrebleG_Y1 + LineInterval - PointY
+                lY = BassF_Y1 + LineInterval - PointY
                 For l = 1 To (11 - Position) \ 2
                     flagGraphics.DrawLine(Pens.Black, lX1, lY, lX2, lY)
                     lY += LineInterval
                 Next l
             ElseIf Position > 49 Then
-                lY = BassF_Y1 - LineInterval - PointY
+                lY = TrebleG_Y1 - LineInterval - PointY
                 For l = 1 To (Position - 49) \ 2
                     flagGraphics.DrawLine(Pens.Black, lX1, lY, lX2, lY)
                     lY -= LineInterval
                 Next l
             ElseIf Position < 41 And Position >= 35 Then
-                lY = BassF_Y2 + LineInterval - PointY
+                lY = TrebleG_Y2 + LineInterval - PointY
                 For l = 1 To (41 - Position) \ 2
                     flagGraphics.DrawLine(Pens.Black, lX1, lY, lX2, lY)
                     lY += LineInterval
                 Next l
             ElseIf Position > 19 And Position <= 28 Then
-                lY = TrebleG_Y2 - LineInterval - PointY
+                lY = BassF_Y2 - LineInterval - PointY
                 For l = 1 To (Position - 19) \ 2
                     flagGraphics.DrawLine(Pens.Black, lX1, lY, lX2, lY)
                     lY -= LineInterval
