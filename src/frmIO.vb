@@ -1272,18 +1272,18 @@ Public Class frmIO
         With cNote
             .Area(Index) = n.nArea
             .AreaForBar(Index) = n.nAreaForBar
-            .Bar(Index) = CInt(n.nBar)
-            .Beat(Index) = CShort(n.nBeat)
-            .Dot(Index) = CShort(n.nDot)
-            .Duration(Index) = CSng(n.nDuration)
+            .Bar(Index) = n.nBar
+            .Beat(Index) = n.nBeat
+            .Dot(Index) = n.nDot
+            .Duration(Index) = n.nDuration
             .Enabled(Index) = n.nEnabled
             .FixedVoice(Index) = n.nFixedVoice
-            .Height(Index) = CSng(n.nHeight)
+            .Height(Index) = n.nHeight
             .Layer(Index) = n.nLayer
             .Slide(Index) = n.nSlide
             .LinkItem(Index) = n.nLinkItem
             .LinkOther(Index) = n.nLinkOther
-            .LinkValue(Index) = CShort(n.nLinkValue)
+            .LinkValue(Index) = n.nLinkValue
             .Position(Index) = n.nPosition
             ' Position on the page is rebuilt from Area, Slide and Position, and Steps from the
             ' new Y. The stored nLocationX, nLocationY and nSteps are not used, so layout changes
@@ -1298,7 +1298,7 @@ Public Class frmIO
             .TieIndex(Index) = n.nTieIndex
             .TieIndexPre(Index) = n.nTieIndexPre
             .Visible(Index) = n.nVisible
-            .Voice(Index) = CShort(n.nVoice)
+            .Voice(Index) = n.nVoice
 
             .Int1(Index) = n.nInt1
             .Int2(Index) = n.nInt2
@@ -1530,7 +1530,7 @@ Public Class frmIO
         Dim cmbB As ComboBox = CType(colcmbAnswer.Item(ComboID), ComboBox)
 
         Dim MyFile As New System.IO.FileInfo(FileName)
-        Dim AnswerPath As String = CType(MyFile.DirectoryName, String) & "\Answer"
+        Dim AnswerPath As String = MyFile.DirectoryName & "\Answer"
         Dim AnswerFiles As New Collection
         Dim AnswerSum(1) As Short
 
@@ -1617,7 +1617,7 @@ Public Class frmIO
     ''' </summary>
     Private Function Set_Answer(ByVal FileName As String, ByVal IsUpdate As Boolean) As Collection
         Dim MyFile As New System.IO.FileInfo(FileName)
-        Dim AnswerPath As String = CType(MyFile.DirectoryName, String) & "\Answer"
+        Dim AnswerPath As String = MyFile.DirectoryName & "\Answer"
         Dim AnswerFiles As New Collection
         Dim AnswerSum(1) As Short
 
@@ -1817,9 +1817,9 @@ Public Class frmIO
                         .BackColor = Color.Lavender
                         .Margin = New System.Windows.Forms.Padding(0)
                         If Not ExeName = "" Then
-                            MyName = ExeName & "_" & CType(ScorePro.Title, String)
+                            MyName = ExeName & "_" & ScorePro.Title
                         Else
-                            MyName = CType(ScorePro.Title, String)
+                            MyName = ScorePro.Title
                         End If
                         .Text = MyName
                         .Tag = MyFile
@@ -2221,7 +2221,7 @@ Public Class frmIO
                     .Duration(Index) = GetNewDuration(CSng(NotesName.Substring(1)))
                     ' An accidental is created only when HalfCheck returns a sign. The note and
                     ' its SharpFlat then point at each other.
-                    Dim Half As String = HalfCheck(CType(.PitchNumber(Index), Short))
+                    Dim Half As String = HalfCheck(.PitchNumber(Index))
                     If Not Half = "" Then
                         MaxSharpFlatIndex += 1
                         Dim Y As New SharpFlat

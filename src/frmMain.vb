@@ -381,8 +381,8 @@ Public Class frmMain
                             With ChordBox
                                 .BringToFront()
                                 SelectChord(.Area, .Index)
-                                If CType((ChordBox.Items.Count), Integer) > ChordLabel.Tag Then
-                                    CType(ChordBox, ComboBox).SelectedIndex = ChordLabel.Tag
+                                If ChordBox.Items.Count > ChordLabel.Tag Then
+                                    ChordBox.SelectedIndex = ChordLabel.Tag
                                 End If
                                 .DroppedDown = True
                                 .Visible = True
@@ -447,7 +447,7 @@ Public Class frmMain
                                 End If
                             Else
                                 If (.ChordIndex > 0) Then
-                                    fChord.ChordBuild(.ChordIndex, Score.Tonality(.Area), CType(Score.IsMinor(.Area), Boolean))
+                                    fChord.ChordBuild(.ChordIndex, Score.Tonality(.Area), Score.IsMinor(.Area))
                                 End If
                             End If
                             .BringToFront()
@@ -1621,7 +1621,7 @@ Public Class frmMain
                 ' the note to its stored location.
                 If CurMoveArea = CurArea Then
                     Note.SetCurrentNote(mClickIndex)
-                    Note.MouseUp(NotesAreaX(CurMoveArea), NotesAreaY(e.Y), CType(.picScore, PictureBox))
+                    Note.MouseUp(NotesAreaX(CurMoveArea), NotesAreaY(e.Y), .picScore)
                 Else
                     Dim PositionX, PositionY As Single
                     With cNote
