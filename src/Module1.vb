@@ -248,9 +248,8 @@ Module Module1
     Public Const subFont As String = "mfont31"
 
     ''' <summary>
-    ''' PositionY, GetPitchNumber and BadPosition use 35 as a literal for the lowest upper-staff
-    ''' position. BadPosition also uses 28 as a literal for the highest lower-staff position it
-    ''' checks.
+    ''' The lowest upper-staff position, which PositionY, GetPitchNumber and BadPosition test, and
+    ''' the highest lower-staff position BadPosition checks.
     ''' </summary>
     Public Const AltPosition As Short = 35
     Public Const TnrPosition As Short = 28
@@ -609,13 +608,13 @@ Module Module1
     ''' </summary>
     Public Function GetPitchNumber(ByVal Position As Short, ByVal IsDefault As Boolean, ByVal Area As Integer) As Short
         If IsDefault Then
-            If Position >= 35 Then
+            If Position >= AltPosition Then
                 Return ArrayDefaultTonality(Position - 18)
             Else
                 Return ArrayDefaultTonality(Position)
             End If
         Else
-            If Position >= 35 Then
+            If Position >= AltPosition Then
                 Return ArrayTonality(Position - 18)
             Else
                 Return ArrayTonality(Position)
@@ -757,7 +756,7 @@ Module Module1
     ''' 8 px above GetScoreY(2).
     ''' </summary>
     Public Function PositionY(ByVal Position As Short, ByVal Steps As Integer) As Single
-        If Position >= 35 Then
+        If Position >= AltPosition Then
             Return GetScoreY(2, CShort(Steps)) - 4.0F * (Position - 41)
         Else
             Return GetScoreY(4, CShort(Steps)) - 4.0F * (Position - 11)
@@ -1020,7 +1019,7 @@ Module Module1
                     If Position < GetPosition(Score.RangeSopL, 4, Area) Or Position > GetPosition(Score.RangeSopH, 4, Area) Then Result = 4
             End Select
         Else
-            If Position >= 35 Then
+            If Position >= AltPosition Then
                 ' Later tests may replace 6 with 4 or 3. The crossing tests run only if nothing
                 ' has been found so far.
                 If CurrentArea(Area, "BeUpperM") = 2 Then Result = 6
@@ -1041,7 +1040,7 @@ Module Module1
                         If CType(colNotes(AltoIndex), clsNotes).Position(AltoIndex) > Position Then Result = 8
                     End If
                 End If
-            ElseIf Position <= 28 Then
+            ElseIf Position <= TnrPosition Then
                 If CurrentArea(Area, "BeLowerM") = 2 Then Result = 5
                 If PitchNumber > Score.RangeBasH And PitchNumber <= Score.RangeTnrH Then
                     If CurrentArea(Area, "BeTenor") > 0 Then Result = 2

@@ -396,21 +396,21 @@ Public Class frmPrintPreview
                 For i = 1 To ((CurPosition - 49) \ 2)
                     Grf.DrawLine(Pens.Black, StartLineNumX, subC, EndLineNumX, subC)
                     PrintGrafic(PicNum).DrawLine(Pens.Black, StartLineNumX, subC, EndLineNumX, subC)
-                    subC -= 8
+                    subC -= PLineInterval
                 Next i
             ElseIf CurPosition < 41 And (CurPosition >= 35) Then
                 Dim subC As Single = ScoreY2 + PLineInterval - Length
                 For i = 1 To ((41 - CurPosition) \ 2)
                     Grf.DrawLine(Pens.Black, StartLineNumX, subC, EndLineNumX, subC)
                     PrintGrafic(PicNum).DrawLine(Pens.Black, StartLineNumX, subC, EndLineNumX, subC)
-                    subC += 8
+                    subC += PLineInterval
                 Next i
             ElseIf CurPosition > 19 And (CurPosition <= 28) Then
                 Dim subC As Single = ScoreY3 - PLineInterval - Length
                 For i = 1 To ((CurPosition - 19) \ 2)
                     Grf.DrawLine(Pens.Black, StartLineNumX, subC, EndLineNumX, subC)
                     PrintGrafic(PicNum).DrawLine(Pens.Black, StartLineNumX, subC, EndLineNumX, subC)
-                    subC -= 8
+                    subC -= PLineInterval
                 Next i
             End If
             Grf.Dispose()
