@@ -1537,7 +1537,7 @@ Public Class frmMain
                                                 With collblPos.Item(CurPosIndex)
                                                     ' A width above 8 means the label is still widened;
                                                     ' 8 is the size LeavelblPos restores.
-                                                    If .Width > CShort(8) Then
+                                                    If .Width > lblPosSize Then
                                                         .Visible = False
                                                         ' Worked: with Resolution 4, tags 1, 5 and 9 give
                                                         ' (Tag + 3) Mod 4 = 0 and height 8. Other tags get
@@ -1641,7 +1641,7 @@ Public Class frmMain
         If Not fIndicator.lblPlay.Visible Then
             With sender
                 Dim core As Integer = 20
-                Dim PlayButtonheight As Integer = core - 8
+                Dim PlayButtonheight As Integer = core - lblPosSize
                 Dim Area As Integer = .Tag
                 If CurrentArea(Area, "PitchNoteCount") > 0 Then
                     ' Worked: growing from 8 to 20 px adds 12, so moving 6 px left and up keeps
@@ -1684,13 +1684,11 @@ Public Class frmMain
     ''' by CheckNotePitch.
     ''' </summary>
     Public Sub LeavelblPos(ByVal PosLabel As Label)
-        Dim core As Integer = 20
-        Dim PlayButtonheight As Integer = core - 8
         With PosLabel
             Dim Area As Integer = .Tag
             If CurrentArea(Area, "PitchNoteCount") > 0 Then
                 .Location = New Point(ArrayLabelPos(Area, 0), ArrayLabelPos(Area, 1))
-                .Size = New Size(8, 8)
+                .Size = New Size(lblPosSize, lblPosSize)
                 .Image = Nothing
                 PosLabel.Refresh()
                 If Area = StartPlayArea Then
