@@ -405,12 +405,11 @@ Public Class frmIO
                         If Parent = "" Then
                             Dim AnswerDirectory As String = FilePathName.Substring(0, FilePathName.Length - MyFileName.Length) & "Answer"
                             If My.Computer.FileSystem.DirectoryExists(AnswerDirectory) Then
-                                Dim ScoreName As String = MyFileName
                                 Dim AnswerFiles As New Collection
                                 For Each FName In My.Computer.FileSystem.GetFiles(AnswerDirectory, FileIO.SearchOption.SearchTopLevelOnly, "*.hmn")
                                     Dim hmnFile As New System.IO.FileInfo(FName)
                                     Dim ahmnName As String = hmnFile.Name
-                                    If ScoreName = ahmnName.Substring(0, ahmnName.Length - 7) & ".hmn" Then
+                                    If MyFileName = ahmnName.Substring(0, ahmnName.Length - 7) & ".hmn" Then
 
                                         AnswerFiles.Add(FName)
                                     End If
@@ -746,8 +745,7 @@ Public Class frmIO
         Dim FileNum As Integer
         Try
             FileNum = FreeFile()
-            Dim TimerStart As Boolean = fControl.TimerPlay.Enabled
-            If TimerStart Then fControl.Stop_Music()
+            If fControl.TimerPlay.Enabled Then fControl.Stop_Music()
             fMain.Visible = False
             fMain.Cursor = Cursors.WaitCursor
             With frmBase
