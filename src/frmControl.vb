@@ -131,8 +131,12 @@ Public Class frmControl
                     Exit Sub
                 End If
 
+                ' There is one area per Resolution subdivision of each beat. 4 bars of 4/4 at
+                ' Resolution 4 gives 4 * 4 * 4 = 64 areas.
+                AreaCount = Score.Bars * Score.TimeSignature_Upper * Score.Resolution
+
                 With frmBase
-                    .PrgBar.Maximum = Score.Bars * Score.TimeSignature_Upper * Score.Resolution
+                    .PrgBar.Maximum = AreaCount
                     .PrgBar.Minimum = 0
                     .PrgBar.Value = 0
                     .PrgBar.Visible = True
@@ -140,10 +144,6 @@ Public Class frmControl
                 End With
 
                 fIndicator.lblPlay.Visible = True
-
-                ' There is one area per Resolution subdivision of each beat. 4 bars of 4/4 at
-                ' Resolution 4 gives 4 * 4 * 4 = 64 areas.
-                AreaCount = Score.Bars * Score.TimeSignature_Upper * Score.Resolution
 
                 ' Both dimensions are used from index 1, with voices 1 to 4.
                 ReDim ArrayPitch(AreaCount, 4)
