@@ -2666,7 +2666,9 @@ Exit_Sub:
 Exit_Sub1:
                     Else
                         If Not SharpFlat.Visible Then cSharpFlat.HalfVisible(SharpFlat.Index, True)
-                        .PitchNumber(Index) = UnDoPitchNumber
+                        ' The note keeps its own sign, so its pitch is its position's pitch shifted
+                        ' by that sign.
+                        .PitchNumber(Index) = GetPitchNumber(.Position(Index), False, Area) + SharpFlat.UpDown
                         GoTo Exit_Function
                     End If
                 End If

@@ -348,7 +348,7 @@ Public Class frmIO
                             ' An empty path means the save was stopped or failed, so the menus
                             ' keep their current state.
                             If Not AnswerPath = "" Then
-                                Set_Answer(Score.Parent, True)
+                                Set_Answer(FileName, True)
                                 With frmBase
                                     .ReplaceRToolStripMenuItem.Enabled = True
                                     .SaveToolStripButton.ToolTipText = fMessage.StringWord(96)
@@ -785,7 +785,8 @@ Public Class frmIO
             FileGet(FileNum, DataCount)
 
             ' Labels are staged in colChordLabelTemp under keys "1" to "n". It is filled before
-            ' Score_Initialize and cleared right after it, so it only carries data into that call.
+            ' Score_Initialize and cleared right after it, or in Finally when a read fails, so it
+            ' only carries data into that call.
             For n = 1 To DataCount
                 FileGet(FileNum, cLabelPropaty)
                 colChordLabelTemp.Add(cLabelPropaty, CStr(n))
@@ -854,6 +855,7 @@ Public Class frmIO
         Finally
             ' FileClose with no argument closes every handle opened with FileOpen.
             FileClose()
+            colChordLabelTemp.Clear()
         End Try
 
         If Not CheckOK Then
@@ -1777,14 +1779,20 @@ Public Class frmIO
 
             For Each MyFile In My.Computer.FileSystem.GetFiles(FolderName, FileIO.SearchOption.SearchTopLevelOnly, "*.hmn")
                 FileOpen(FileNum, MyFile, OpenMode.Binary, OpenAccess.Read)
-                FileGet(FileNum, AppInfo)
-                ' Only the header is read here. AppInfo is followed by ScorePro, so ScorePropaty
-                ' must decode the same bytes that SaveFiles wrote for Score, at least through the
-                ' fields used below (IsExercises, Parent, Title, Tonality, IsMinor, time
-                ' signature, Bars, IsBase). Changing the Score record without changing this mirror
-                ' breaks the panel list.
-                FileGet(FileNum, ScorePro)
-                FileClose()
+                Try
+                    FileGet(FileNum, AppInfo)
+                    ' Only the header is read here. AppInfo is followed by ScorePro, so ScorePropaty
+                    ' must decode the same bytes that SaveFiles wrote for Score, at least through the
+                    ' fields used below (IsExercises, Parent, Title, Tonality, IsMinor, time
+                    ' signature, Bars, IsBase). Changing the Score record without changing this
+                    ' mirror breaks the panel list.
+                    FileGet(FileNum, ScorePro)
+                Catch
+                    ' A file whose header cannot be read gets no panel, and the rest are listed.
+                    Continue For
+                Finally
+                    FileClose()
+                End Try
                 ' Only exercises without a Parent get a panel. Answer files in the same folder are
                 ' skipped and reach the UI only through their exercise's combo.
                 If ScorePro.IsExercises And ScorePro.Parent = "" Then
@@ -1977,6 +1985,8 @@ Public Class frmIO
 
     Private Sub Label_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim lbl As Label = CType(sender, Label)
+        ' Declining to discard unsaved work cancels the open, as in the other open paths.
+        If Not SaveCheck() Then Exit Sub
         PanelColor(lbl)
         ' The panel's Tag path is opened directly. Label handlers never go through the answer
         ' combo.

@@ -209,7 +209,7 @@ Public Class frmPrintPreview
         Dim ScoreY As Single
         Dim PPaddingTopStep As Int32
         PPaddingTopStep = PStepBottom + PStepTop + PClefInterval + 64
-        EduSpace = EduHeight * (StepCount - 1)
+        EduSpace = EduHeight
         Select Case GetPoint
             Case 1
                 ScoreY = PTopMargin + Header + StepCount * PPaddingTopStep + PStepTop + EduSpace * (StepCount - 1) + ScoreY_Adjust
@@ -560,7 +560,7 @@ Public Class frmPrintPreview
                         pNotes.LocationY = NotesTop
                         ' Steps is used only to compare two notes in Draw_Tie, to tell whether a
                         ' tie stays within one system.
-                        pNotes.Steps = GetSteps(NotesTop)
+                        pNotes.Steps = GetSteps(NotesTop, IsEducate)
                         pNotes.Voice = .Voice(CurBar)
                         ' Every note adds one entry, enabled or not, so colPNotes(i) always holds
                         ' the printed position of colNotes(i). Draw_Tie looks tie ends up by note
@@ -820,8 +820,9 @@ Public Class frmPrintPreview
             CurDegrees = 1000.0 / width
             '後の段
             PrintGrafic(PicNum1).DrawArc(CurPen, drowx, drowy, width, cvnum, CurDegrees * Flag, (180 - CurDegrees * 2) * Flag)
-            Dim r1 As New Rectangle(StepWidth + 20 + 1, y_right - cvnum, Canvas.Width - (PStepWidth + 20), cvnum * 2)
-            PrintGrafic(PicNum2).FillRectangle(Brushes.White, r1)
+            ' The part past the staff's end is painted out on the start note's page.
+            Dim r1 As New Rectangle(PStepWidth + 20 + 1, y_right - cvnum, FlagPrint(PicNum1).Width - (PStepWidth + 20), cvnum * 2)
+            PrintGrafic(PicNum1).FillRectangle(Brushes.White, r1)
 
             '前の段
             Dim PicNum As Short = pe.Area
@@ -1082,6 +1083,9 @@ Public Class frmPrintPreview
         ' stepMargin, the part of StepX that no whole bar fills, is added back so staff lines run
         ' to the right margin.
         Dim stepx_width As Single = stepChord * CurTimeSignature_Upper * PNoteWidth + PClefWidth + PHalfWidth * Score.Tonality(0) + stepMargin + PNoteWidth / 2 * stepChord
+        ' Draw_Tie reads PStepWidth + 20 as the staff's right end, as the screen reads StepWidth
+        ' after its 20-pixel LeftMargin.
+        PStepWidth = PLeftMargin + PScoreLeftMargin + stepx_width - 20
 
         ' CShort(True) is -1, so education mode draws 2 grand staves per system and normal mode
         ' draws 1. The second staff holds the locked notes, drawn again EduHeight lower.
@@ -1856,6 +1860,9 @@ Public Class frmPrintPreview
         ' calls and between print jobs, so every branch that ends a job resets it to 1 for the
         ' next job.
         Static i As Integer = 1
+        ' A job that starts after page 1 begins at its first page, so no blank sheet is sent for
+        ' the pages before it.
+        If i < e.PageSettings.PrinterSettings.FromPage Then i = e.PageSettings.PrinterSettings.FromPage
         Dim PicBox As PictureBox = colPicPrint.Item(i)
         Dim PImage As Drawing.Image
         Dim PrectF As New Drawing.RectangleF(0, 0, PicBox.Width, PicBox.Height)

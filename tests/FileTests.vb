@@ -22,6 +22,18 @@ Public Class FileTests
         Assert.Equal({fMessage.StringWord(325)}, TestApp.Dialogs)
         Assert.True(fMain.Visible)
         Assert.Equal(fMessage.StringWord(502), TestApp.Base.lblMessage.Text)
+
+        ' A file cut off in its last chord label fails to read (one error box), and the next open
+        ' still reads its labels.
+        Dim Chords As Byte() = {5, 0, 0, 0, 1, 0, 0, 0}
+        Dim Cut As Integer = Enumerable.Range(0, Bytes.Length).First(Function(At) Bytes.Skip(At).Take(8).SequenceEqual(Chords))
+        IO.File.WriteAllBytes(Other, IO.File.ReadAllBytes(Path).Take(Cut - 10).ToArray())
+        TestApp.Dialogs.Clear()
+        fIO.OpenFiles(Other)
+        Assert.Single(TestApp.Dialogs)
+        TestApp.Dialogs.Clear()
+        fIO.OpenFiles(Path)
+        Assert.Empty(TestApp.Dialogs)
     End Sub
 
     ''' <summary>Save As names the new file in the status bar and the indicator.</summary>
@@ -44,6 +56,14 @@ Public Class FileTests
 
         Assert.Equal("dth-saveas.hmn", TestApp.Base.lblTitle.Text)
         Assert.Equal(NewPath, fIndicator.lblFilePath.Text)
+
+        ' With File > New's edit commands shown, Save writes the file in place with no error box.
+        TestApp.Base.EditNewToolStripButtons(True)
+        TestApp.Dialogs.Clear()
+        fIO.Replace_Files()
+        TestApp.Base.EditNewToolStripButtons(False)
+        Assert.Empty(TestApp.Dialogs)
+        Assert.True(TestApp.Base.ReplaceRToolStripMenuItem.Enabled)
     End Sub
 
     ''' <summary>After an answer is deleted (OK), key input finds no areas instead of ending the program.</summary>

@@ -13,9 +13,9 @@ Public Class NoteEditTests
         GetType(Control).GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {Args})
     End Sub
 
-    ''' <summary>Moves the mouse to C5 in the treble staff of Area and, unless Button is None, clicks.</summary>
-    Private Shared Sub Mouse(ByVal Button As MouseButtons, ByVal Area As Integer)
-        Dim At As New MouseEventArgs(Button, 1, CInt(NotesPositionXA(Area)), CInt(GetScoreY(1, 1) + 12), 0)
+    ''' <summary>Moves the mouse to C5 (position 46) in the treble staff of Area and, unless Button is None, clicks.</summary>
+    Friend Shared Sub Mouse(ByVal Button As MouseButtons, ByVal Area As Integer)
+        Dim At As New MouseEventArgs(Button, 1, CInt(NotesPositionXA(Area)), CInt(NotesAreaY(Area, 46)), 0)
         Raise(fMain.picScore, "OnMouseMove", At)
         If Button <> MouseButtons.None Then Raise(fMain.picScore, "OnMouseDown", At) : Raise(fMain.picScore, "OnMouseUp", At)
     End Sub
@@ -65,6 +65,18 @@ Public Class NoteEditTests
         Raise(VoiceItem, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
         Assert.True(Panel.IsDisposed)
         Assert.True(cNote.Voice(CurNoteIndex) > 0)
+
+        ' A note with its own sharp keeps the sharp's pitch when the pop-up fixes its voice.
+        Dim Index As Integer = CurNoteIndex
+        Raise(fMain, "OnKeyDown", New KeyEventArgs(Keys.V))
+        Assert.Equal(73, CInt(cNote.PitchNumber(Index)))
+        cNote.Voice(Index) = -2
+        Mouse(MouseButtons.Right, 1)
+        Panel = Application.OpenForms.OfType(Of frmPanel).Single
+        TestApp.Pump(300)
+        VoiceItem = Panel.Controls.OfType(Of Label).Single(Function(Item) CStr(Item.Tag) = "1")
+        Raise(VoiceItem, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+        Assert.Equal(73, CInt(cNote.PitchNumber(Index)))
     End Sub
 
     <Fact>
