@@ -1729,6 +1729,8 @@ Public Class Notes2
                 If .LinkItem(Index) > 0 Then
                     If .Position(Index) = UnDoPitchNumber Then
                         cSharpFlat.HalfVisible(cNote.LinkItem(Index), True)
+                        ' The sign stays, so it shifts the position's pitch again.
+                        .PitchNumber(Index) += CType(colSharpFlat.Item(.LinkItem(Index)), SharpFlat).UpDown
                     Else
                         cSharpFlat.Delete(.LinkItem(Index), Canvas)
                         .LinkItem(Index) = 0

@@ -66,9 +66,11 @@ Public Class NoteEditTests
         Assert.True(Panel.IsDisposed)
         Assert.True(cNote.Voice(CurNoteIndex) > 0)
 
-        ' A note with its own sharp keeps the sharp's pitch when the pop-up fixes its voice.
+        ' A note with its own sharp keeps the sharp's pitch when it is clicked and when the pop-up
+        ' fixes its voice.
         Dim Index As Integer = CurNoteIndex
         Raise(fMain, "OnKeyDown", New KeyEventArgs(Keys.V))
+        Mouse(MouseButtons.Left, 1)
         Assert.Equal(73, CInt(cNote.PitchNumber(Index)))
         cNote.Voice(Index) = -2
         Mouse(MouseButtons.Right, 1)
